@@ -531,6 +531,8 @@ L0:
             PM25_1(TotalRecords) = Val(Item)
             If PM25_1(TotalRecords) > VScale Then VScale = PM25_1(TotalRecords)
             Pos2 = InStr(Pos1 - 1, RawData, "-")
+            ' A shorter last line has no "-" after its last pair, whose PM10 runs to the end.
+            If Pos2 = 0 Then Pos2 = Len(RawData) + 1
             Item = Mid(RawData, Pos1 + 1, Pos2 - Pos1 - 1)
             If Err.Number Then Exit Do
             PM10_1(TotalRecords) = Val(Item)
@@ -545,6 +547,7 @@ L0:
             PM25_1(TotalRecords) = Val(Item)
             If PM25_1(TotalRecords) > VScale Then VScale = PM25_1(TotalRecords)
             Pos2 = InStr(Pos1, RawData, "-")
+            If Pos2 = 0 Then Pos2 = Len(RawData) + 1
             Item = Mid(RawData, Pos1 + 1, Pos2 - Pos1 - 1)
             If Err.Number Then Exit Do
             PM10_1(TotalRecords) = Val(Item)
@@ -558,6 +561,7 @@ L0:
             PM25_1(TotalRecords) = Val(Item)
             If PM25_1(TotalRecords) > VScale Then VScale = PM25_1(TotalRecords)
             Pos2 = InStr(Pos1, RawData, "-")
+            If Pos2 = 0 Then Pos2 = Len(RawData) + 1
             Item = Mid(RawData, Pos1 + 1, Pos2 - Pos1 - 1)
             If Err.Number Then Exit Do
             PM10_1(TotalRecords) = Val(Item)

@@ -225,7 +225,8 @@ Partial Public Class MAIN
         Const SW_SHOWNORMAL = 1
         Dim VHandle As Integer
         Dim MyDoc As String = AppPath & "PMS7003 display.pdf"
-        Dim WindowHandle As String = Nothing
+        ' Empty, not Nothing: Mono's marshalling of these ByVal String arguments throws on Nothing.
+        Dim WindowHandle As String = ""
         Dim ApiVar As Integer
         VHandle = GetDesktopWindow()
         ApiVar = ShellExecute(VHandle, "Open", MyDoc, WindowHandle, 0, SW_SHOWNORMAL)

@@ -324,7 +324,7 @@ Partial Public Class MAIN
         DataDisplay_S1.ButRaw10.Text = Str(RawGt10_0um_1)
     End Sub
 
-    Sub ComRX_ISR_1()
+    Sub ComRX_ISR_1() Handles SerialPort1.DataReceived
         On Error GoTo ExitSub
         ' DataState_1 and BuffCount_1 are Static so a frame split across two reads carries on
         ' where the last read stopped.
@@ -558,8 +558,8 @@ ExitSub:
                     AutoSaveCount_2 = 0
                     Minutecounter_2 = 0
                     If Auto_Save Then
-                        ClearData_2_OnSave()
                         SaveSensorDataS2()
+                        ClearData_2_OnSave()
                         SaveSettings()
                     End If
                     TimeRunning_2 = 0

@@ -59,7 +59,7 @@ Partial Public Class MAIN
 
     End Sub
 
-    Sub ComRX_ISR_2()
+    Sub ComRX_ISR_2() Handles SerialPort2.DataReceived
 
         ' Any error, such as a read or a buffer index failing, silently ends this call.
         ' StartDetect and BuffPtr keep their values for the next call.
@@ -469,7 +469,7 @@ BuffError:
 
     End Sub
 
-    Sub ComRX_ISR_3()
+    Sub ComRX_ISR_3() Handles SerialPort3.DataReceived
 
         On Error GoTo BuffError
 

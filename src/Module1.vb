@@ -128,12 +128,13 @@ Module Module1
 
     ''' <summary>
     ''' These images load when the module is first used. A missing image file makes that first
-    ''' access fail with a TypeInitializationException. Image.FromFile keeps the file locked while
-    ''' the image exists.
+    ''' access fail with a TypeInitializationException. Each file is read through managed file I/O
+    ''' (a stream the image keeps open while it exists), so the path resolves like the program's
+    ''' other files.
     ''' </summary>
-    Public LED_RXON As Image = Image.FromFile(AppPath & "Images\LEDGreen.png")
-    Public LED_RXOFF As Image = Image.FromFile(AppPath & "Images\LEDclr.png")
-    Public LED_RXRED As Image = Image.FromFile(AppPath & "Images\LEDRed.png")
+    Public LED_RXON As Image = Image.FromStream(IO.File.OpenRead(AppPath & "Images\LEDGreen.png"))
+    Public LED_RXOFF As Image = Image.FromStream(IO.File.OpenRead(AppPath & "Images\LEDclr.png"))
+    Public LED_RXRED As Image = Image.FromStream(IO.File.OpenRead(AppPath & "Images\LEDRed.png"))
 
 #Region "VARS"
     Public AQI25_NOW_1 As Double
@@ -255,7 +256,7 @@ Module Module1
     Public Sensor3LTcount As Long = 0
     Public Sensor4LTcount As Long = 0
     ''' <summary>
-    ''' Clears the sample counts and the PM2.5 totals of all four long-term averages.
+    ''' Clears the sample counts and the PM2.5 and PM10 totals of all four long-term averages.
     ''' </summary>
     Public Sub ResetLTAQI()
         On Error Resume Next
@@ -267,6 +268,10 @@ Module Module1
         Sensor2LTP25 = 0
         Sensor3LTP25 = 0
         Sensor4LTP25 = 0
+        Sensor1LTP10 = 0
+        Sensor2LTP10 = 0
+        Sensor3LTP10 = 0
+        Sensor4LTP10 = 0
     End Sub
 #End Region
     Public CalcLongTermAQI As Boolean = False
@@ -971,17 +976,17 @@ Module Module1
             ' reads like "12,30".
             savedat = Trim(Str(DataPM25_1(i)))
             savedat = savedat & "," & Trim(Str(DataPM10_1(i)))
-            If i < LogDataCount_1 Then
+            If i < LogDataCount_1 - 1 Then
                 i += 1
             Else : GoTo Out
             End If
             savedat = savedat & "-" & Trim(Str(DataPM25_1(i))) & "," & Trim(Str(DataPM10_1(i)))
-            If i < LogDataCount_1 Then
+            If i < LogDataCount_1 - 1 Then
                 i += 1
             Else : GoTo Out
             End If
             savedat = savedat & "-" & Trim(Str(DataPM25_1(i))) & "," & Trim(Str(DataPM10_1(i)))
-            If i < LogDataCount_1 Then
+            If i < LogDataCount_1 - 1 Then
                 i += 1
             Else : GoTo Out
             End If
@@ -1052,17 +1057,17 @@ SaveDataErr_1:
         For i = 0 To LogDataCount_2 - 1
             savedat = Trim(Str(DataPM25_2(i)))
             savedat = savedat & "," & Trim(Str(DataPM10_2(i)))
-            If i < LogDataCount_2 Then
+            If i < LogDataCount_2 - 1 Then
                 i += 1
             Else : GoTo Out
             End If
             savedat = savedat & "-" & Trim(Str(DataPM25_2(i))) & "," & Trim(Str(DataPM10_2(i)))
-            If i < LogDataCount_2 Then
+            If i < LogDataCount_2 - 1 Then
                 i += 1
             Else : GoTo Out
             End If
             savedat = savedat & "-" & Trim(Str(DataPM25_2(i))) & "," & Trim(Str(DataPM10_2(i)))
-            If i < LogDataCount_2 Then
+            If i < LogDataCount_2 - 1 Then
                 i += 1
             Else : GoTo Out
             End If
@@ -1132,17 +1137,17 @@ SaveDataErr_2:
         For i = 0 To LogDataCount_3 - 1
             savedat = Trim(Str(DataPM25_3(i)))
             savedat = savedat & "," & Trim(Str(DataPM10_3(i)))
-            If i < LogDataCount_3 Then
+            If i < LogDataCount_3 - 1 Then
                 i += 1
             Else : GoTo Out
             End If
             savedat = savedat & "-" & Trim(Str(DataPM25_3(i))) & "," & Trim(Str(DataPM10_3(i)))
-            If i < LogDataCount_3 Then
+            If i < LogDataCount_3 - 1 Then
                 i += 1
             Else : GoTo Out
             End If
             savedat = savedat & "-" & Trim(Str(DataPM25_3(i))) & "," & Trim(Str(DataPM10_3(i)))
-            If i < LogDataCount_3 Then
+            If i < LogDataCount_3 - 1 Then
                 i += 1
             Else : GoTo Out
             End If
@@ -1211,17 +1216,17 @@ SaveDataErr_3:
         For i = 0 To LogDataCount_4 - 1
             savedat = Trim(Str(DataPM25_4(i)))
             savedat = savedat & "," & Trim(Str(DataPM10_4(i)))
-            If i < LogDataCount_4 Then
+            If i < LogDataCount_4 - 1 Then
                 i += 1
             Else : GoTo Out
             End If
             savedat = savedat & "-" & Trim(Str(DataPM25_4(i))) & "," & Trim(Str(DataPM10_4(i)))
-            If i < LogDataCount_4 Then
+            If i < LogDataCount_4 - 1 Then
                 i += 1
             Else : GoTo Out
             End If
             savedat = savedat & "-" & Trim(Str(DataPM25_4(i))) & "," & Trim(Str(DataPM10_4(i)))
-            If i < LogDataCount_4 Then
+            If i < LogDataCount_4 - 1 Then
                 i += 1
             Else : GoTo Out
             End If
