@@ -946,9 +946,10 @@ Module Module1
         save_pt = "DATA_" & Mid(Date_This, 7, 4) & "\"
 
         ' MkDir raises an error when the folder already exists. Errors are ignored for that one
-        ' call, and the error handler is restored right after.
+        ' call, and the error handler is restored right after. The folder is named without the
+        ' trailing backslash, which Mono would keep as part of the name.
         On Error Resume Next
-        MkDir(save_pt)
+        MkDir(Left(save_pt, Len(save_pt) - 1))
         On Error GoTo SaveDataErr_1
 
         ' This StreamWriter constructor replaces any file already at the path. Names only resolve
@@ -1040,7 +1041,7 @@ SaveDataErr_1:
         save_pt = "DATA_" & Mid(Date_This, 7, 4) & "\"
 
         On Error Resume Next
-        MkDir(save_pt)
+        MkDir(Left(save_pt, Len(save_pt) - 1))
         On Error GoTo SaveDataErr_2
 
         file = New System.IO.StreamWriter(AppPath & save_pt & Fn)
@@ -1120,7 +1121,7 @@ SaveDataErr_2:
         save_pt = "DATA_" & Mid(Date_This, 7, 4) & "\"
 
         On Error Resume Next
-        MkDir(save_pt)
+        MkDir(Left(save_pt, Len(save_pt) - 1))
         On Error GoTo SaveDataErr_3
 
         file = New System.IO.StreamWriter(AppPath & save_pt & Fn)
@@ -1199,7 +1200,7 @@ SaveDataErr_3:
         save_pt = "DATA_" & Mid(Date_This, 7, 4) & "\"
 
         On Error Resume Next
-        MkDir(save_pt)
+        MkDir(Left(save_pt, Len(save_pt) - 1))
         On Error GoTo SaveDataErr_4
 
         file = New System.IO.StreamWriter(AppPath & save_pt & Fn)

@@ -1,17 +1,8 @@
-Imports System.ComponentModel
 Imports System.IO
 Imports MilaVio
 
 Public Class FileTests
     Inherits ProgramTest
-
-    ''' <summary>Picks a file as the FILE dialog would, through its FileOk handler.</summary>
-    Protected Sub OpenLog(ByVal FileName As String)
-        Run(Sub()
-                Form.FileDialog.FileName = FileName
-                Invoke(Form, "FileDialog_FileOk", Form.FileDialog, New CancelEventArgs())
-            End Sub)
-    End Sub
 
     Private Sub ScrollTo(ByVal Value As Integer)
         Form.HScrollBar.Value = Value

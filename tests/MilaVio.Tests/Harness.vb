@@ -121,7 +121,12 @@ Public MustInherit Class ProgramTest
 
     Protected Shared ReadOnly Folder As String = AppPath.TrimEnd("\"c)
 
+    ''' <summary>Each test starts as a new run of the program would: Module1 anew, no Cht.ini, no logs.</summary>
     Protected Sub New()
+        For Each Shared_ As FieldInfo In GetType(Module1).GetFields(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static)
+            If Not Shared_.IsLiteral Then Shared_.SetValue(Nothing, Nothing)
+        Next
+        GetType(Module1).TypeInitializer.Invoke(Nothing, Nothing)
         File.Delete(Path.Combine(Folder, "Cht.ini"))
         For Each Saved As String In Directory.GetDirectories(Folder, "DATA_*")
             Directory.Delete(Saved, True)
@@ -184,6 +189,14 @@ Public MustInherit Class ProgramTest
     Protected Shared Function Reading(ByVal PM25 As Integer, ByVal PM10 As Integer) As Integer()
         Return {3, PM25, PM10, 4, PM25 + 1, PM10 + 1, 1200, 400, 80, 10, 3, 1}
     End Function
+
+    ''' <summary>Picks a file as the FILE dialog would, through its FileOk handler.</summary>
+    Protected Sub OpenLog(ByVal FileName As String)
+        Run(Sub()
+                Form.FileDialog.FileName = FileName
+                Invoke(Form, "FileDialog_FileOk", Form.FileDialog, New ComponentModel.CancelEventArgs())
+            End Sub)
+    End Sub
 
     Protected Shared Function SavedFile(ByVal Sensor As Integer) As String
         Return Directory.GetFiles(Folder, "*S" & Sensor & ".txt", SearchOption.AllDirectories).Single()
