@@ -105,6 +105,8 @@ Public Class ProgramFixture
         Next
         For n As Integer = 0 To 3
             File.Delete($"/DEV/TTYUSB8{n}")
+            File.Delete($"/dev/ttyUSB8{n}")
+            File.Delete($"{PeerDir}/peer{n}")
         Next
     End Sub
 End Class
