@@ -59,10 +59,6 @@ Public Module Ui
         Return Owner.GetType().GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Owner)
     End Function
 
-    Public Sub SetField(ByVal Owner As Object, ByVal Name As String, ByVal Value As Object)
-        Owner.GetType().GetField(Name, BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(Owner, Value)
-    End Sub
-
     Public Function Invoke(ByVal Owner As Object, ByVal Name As String, ParamArray Args As Object()) As Object
         Return Owner.GetType().GetMethod(Name, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).Invoke(Owner, Args)
     End Function
