@@ -148,6 +148,7 @@ Public Class Setings
 
     Private Sub NumericUpDown1_ValueChanged(sender As Object, e As EventArgs) Handles NumericUpDown1.ValueChanged
         ' The control limits this to whole numbers 1 to 8, the auto-save interval in hours.
+        If Settingload Then Exit Sub
         SaveEveryX = Convert.ToInt32(NumericUpDown1.Value)
     End Sub
 End Class

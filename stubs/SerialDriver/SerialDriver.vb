@@ -1,6 +1,9 @@
 ' Stand-in for what the Windows serial driver gives MilaVio and Mono's SerialPort lacks (see
 ' ../../README.md). It patches Mono's System.IO.Ports through Lib.Harmony, then starts MilaVio,
 ' which the build copies into this program's folder, so AppPath is still the program's folder.
+' DataReceived is raised through the SynchronizationContext of the thread that opened the port (the
+' UI thread here), with Send: Mono's Windows Forms and libgdiplus are not safe for the control
+' properties that the program's handlers set, from another thread.
 Imports System.IO.Ports
 Imports System.Reflection
 Imports HarmonyLib
@@ -18,7 +21,8 @@ Public Module SerialDriver
 
     ''' <summary>
     ''' On Windows ReceivedBytesThreshold and DiscardNull take their value, Open works without modem
-    ''' lines (a pty has none), and DataReceived is raised on a worker thread while bytes wait.
+    ''' lines (a pty has none), and DataReceived is raised while bytes wait, here on the thread that
+    ''' opened the port.
     ''' </summary>
     Public Sub Install()
         Dim Patches As New Harmony("MilaVio.SerialDriver")
@@ -35,17 +39,19 @@ Public Module SerialDriver
     End Function
 
     Private Sub Opened(ByVal __instance As SerialPort)
-        Dim Watcher As New Threading.Thread(Sub() RaiseDataReceived(__instance, PortStream.GetValue(__instance)))
+        Dim Opener As Threading.SynchronizationContext = If(Threading.SynchronizationContext.Current, New Threading.SynchronizationContext())
+        Dim Watcher As New Threading.Thread(Sub() RaiseDataReceived(__instance, PortStream.GetValue(__instance), Opener))
         Watcher.IsBackground = True
         Watcher.Start()
     End Sub
 
-    ' One watcher per Open: it ends when the port closes or is opened again on a new stream.
-    Private Sub RaiseDataReceived(ByVal Port As SerialPort, ByVal OpenedStream As Object)
+    ' One watcher per Open: it waits for bytes on its own thread and raises the event through the
+    ' opener's context. It ends when the port closes or is opened again on a new stream.
+    Private Sub RaiseDataReceived(ByVal Port As SerialPort, ByVal OpenedStream As Object, ByVal Opener As Threading.SynchronizationContext)
         Dim Chars As Object = Activator.CreateInstance(GetType(SerialDataReceivedEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Object() {SerialData.Chars}, Nothing)
         Do While Port.IsOpen AndAlso PortStream.GetValue(Port) Is OpenedStream
             Try
-                If Port.BytesToRead > 0 Then OnDataReceived.Invoke(Port, New Object() {Chars})
+                If Port.BytesToRead > 0 Then Opener.Send(Sub(State) OnDataReceived.Invoke(Port, New Object() {Chars}), Nothing)
             Catch
             End Try
             Threading.Thread.Sleep(10)

@@ -28,7 +28,11 @@ Public Class SetupTests
                 Assert.Equal({10, 3}, {DustSampleRate, SaveEveryX})
                 Assert.Equal({False, False, True}, {Auto_Save, ZeroSensors234, ClearGraph_Save})
                 Form.ButtonSETUP.PerformClick()
-                Assert.True(Global.MilaVio.My.MyProject.Forms.Setings.CB_10.Checked)
+                Dim Window As Setings = Global.MilaVio.My.MyProject.Forms.Setings
+                Assert.True(Window.CB_10.Checked)
+                Assert.Equal(3D, Window.NumericUpDown1.Value)
+                Window.Button1.PerformClick()
+                Assert.Equal(3, SaveEveryX)
             End Sub)
     End Sub
 End Class
