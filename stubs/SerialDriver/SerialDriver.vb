@@ -39,14 +39,13 @@ Public Module SerialDriver
     End Function
 
     Private Sub Opened(ByVal __instance As SerialPort)
-        Dim Opener As Threading.SynchronizationContext = If(Threading.SynchronizationContext.Current, New Threading.SynchronizationContext())
+        Dim Opener As Threading.SynchronizationContext = Threading.SynchronizationContext.Current
         Dim Watcher As New Threading.Thread(Sub() RaiseDataReceived(__instance, PortStream.GetValue(__instance), Opener))
         Watcher.IsBackground = True
         Watcher.Start()
     End Sub
 
-    ' One watcher per Open: it waits for bytes on its own thread and raises the event through the
-    ' opener's context. It ends when the port closes or is opened again on a new stream.
+    ' One watcher per Open: it ends when the port closes or is opened again on a new stream.
     Private Sub RaiseDataReceived(ByVal Port As SerialPort, ByVal OpenedStream As Object, ByVal Opener As Threading.SynchronizationContext)
         Dim Chars As Object = Activator.CreateInstance(GetType(SerialDataReceivedEventArgs), BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Object() {SerialData.Chars}, Nothing)
         Do While Port.IsOpen AndAlso PortStream.GetValue(Port) Is OpenedStream
