@@ -14,7 +14,8 @@ Public Class Setings
     End Sub
 
     Private Sub Setings_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        ' Stays True until Load finishes, so Resize ignores the size changes Load makes itself.
+        ' Stays True until Load finishes, so Resize and the auto-save hours box ignore the changes
+        ' that creating the form and Load make themselves.
         Settingload = True
         Setupopen = True
         Me.Width = SettingWidth
