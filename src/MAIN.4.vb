@@ -200,7 +200,7 @@ Partial Public Class MAIN
             If HScrollBar.Value = 0 Then Exit Sub
             ButtonChanged = True
             StartRecordOffset = 0 'start of the file.
-            HScrollBar.Maximum = TotalRecords
+            If Scale_Span < TotalRecords Then HScrollBar.Maximum = TotalRecords - Scale_Span Else HScrollBar.Maximum = TotalRecords
             HScrollBar.Value = StartRecordOffset
             Me.Refresh()
             ButtonChanged = True
@@ -472,10 +472,10 @@ SkipStateChange:
         Dim g1, i As Integer
         Dim XPos, XPosA, YValA, YValB As Integer
         Dim gr As Graphics
-        gr = Me.CreateGraphics
         If SettingLive = True Then Exit Sub
         ' At least two samples are needed to draw one segment.
         If LogDataCount_1 < 2 Then Exit Sub  'not enought data.
+        gr = Me.CreateGraphics
         ' The drawing is incremental. Only segments from ScaleLastPos up to the newest sample are
         ' added, and sample index i maps straight to x with no scrolling.
         For i = ScaleLastPos To LogDataCount_1 - 1
@@ -572,9 +572,11 @@ SkipStateChange:
         End If
     End Sub
 
-    Sub SaveSensor1()
+    Function SaveSensor1() As Boolean
         On Error Resume Next
-        SaveSensorDataS1()
+        ' A failed save returns False and keeps the log.
+        SaveSensor1 = SaveSensorDataS1()
+        If Not SaveSensor1 Then Exit Function
         ' Clearing after a save resets sensor 1's counters and log, then redraws an empty live
         ' graph at the default width.
         If ClearGraph_Save = True Then
@@ -591,7 +593,7 @@ SkipStateChange:
             LiveScale_Span = DefaultLivewidth
             SetLive()
         End If
-    End Sub
+    End Function
 
     Private Sub Timer1Second_Tick(sender As Object, e As EventArgs) Handles Timer1Second.Tick
         On Error Resume Next

@@ -188,10 +188,12 @@ Partial Public Class MAIN
             If AutoSaveCount_1 >= SaveEveryX * 60 Then
                 AutoSaveCount_1 = 0
                 Minutecounter_1 = 0
+                ' A failed save keeps the log, so the next save still holds these readings.
+                Dim Saved As Boolean = True
                 If Auto_Save Then
-                    SaveSensorDataS1()
+                    Saved = SaveSensorDataS1()
                 End If
-                If ClearGraph_Save Then
+                If ClearGraph_Save And Saved Then
                     LOG_Start_1 = ""
                     Date_Start_1 = ""
                     MaxPM10_1 = 0
@@ -209,18 +211,16 @@ Partial Public Class MAIN
             Exit Sub
         Else
             'DustSampleRate = 20,40,60 Slected in Options menu
-            If TIME_IS_UP_1 = 1 Then	   '	  => DustSampleRate
+            If TIME_IS_UP_1 = 1 And AvgCount_1 <> 0 Then	   '	  => DustSampleRate
                 ' The average covers the readings held since the last interval, for example 10, 12
                 ' and 14 give 36 / 3 = 12. The reading that arrives with TIME_IS_UP_1 set is not
-                ' added.
+                ' added. With none held yet, the interval stays open and that reading is summed.
                 If AvgCount_1 <> 0 Then
                     PM25AverageVal_1 = AveragePM2_1 / (AvgCount_1)
                     PM10AverageVal_1 = AveragePM10_1 / (AvgCount_1)
                     DataPM25_1(LogDataCount_1) = PM25AverageVal_1
                     DataPM10_1(LogDataCount_1) = PM10AverageVal_1
                 End If
-                ' If no readings were held, the slot is left unwritten, yet the previous averages
-                ' feed max/min and LogDataCount_1 still advances.
                 If (PM10AverageVal_1 > MaxPM10_1) Then MaxPM10_1 = PM10AverageVal_1
                 If (PM25AverageVal_1 > MaxPM25_1) Then MaxPM25_1 = PM25AverageVal_1
                 If (PM10AverageVal_1 <> 0) Then
@@ -247,10 +247,11 @@ Partial Public Class MAIN
                 If AutoSaveCount_1 >= SaveEveryX * 60 Then
                     AutoSaveCount_1 = 0
                     Minutecounter_1 = 0
+                    Dim Saved As Boolean = True
                     If Auto_Save Then
-                        SaveSensorDataS1()
+                        Saved = SaveSensorDataS1()
                     End If
-                    If ClearGraph_Save Then
+                    If ClearGraph_Save And Saved Then
                         LOG_Start_1 = ""
                         Date_Start_1 = ""
                         MaxPM10_1 = 0
@@ -291,7 +292,7 @@ Partial Public Class MAIN
             DataDisplay_S1.ButAQIVal.Text = CStr(CInt(AQI10_NOW_1))
             ButtonAQI.Text = AQI25Warning_1
             ButtonAQI.BackColor = AQI25_COLOUR_1
-            ButtonAQI.ForeColor = AQI10_FG_1
+            ButtonAQI.ForeColor = AQI25_FG_1
         Else
             ' Display Values:
             DataDisplay_S1.ButAQI.BackColor = AQI25_COLOUR_1
@@ -522,8 +523,7 @@ ExitSub:
                 AutoSaveCount_2 = 0
                 Minutecounter_2 = 0
                 If Auto_Save Then
-                    SaveSensorDataS2()
-                    ClearData_2_OnSave()
+                    If SaveSensorDataS2() Then ClearData_2_OnSave()
                     SaveSettings()
                 End If
             End If
@@ -531,9 +531,9 @@ ExitSub:
             Exit Sub
         Else
             'DustSampleRate = 20,40,60 Slected in Options menu
-            If TIME_IS_UP_2 = 1 Then	   '	  => DustSampleRate
+            If TIME_IS_UP_2 = 1 And AvgCount_2 <> 0 Then	   '	  => DustSampleRate
                 ' The average covers only the readings summed since the last interval. With
-                ' AvgCount_2 at 0, the previous averages are reused for max/min.
+                ' AvgCount_2 at 0 the interval stays open, so no stale average is logged.
                 If AvgCount_2 <> 0 Then
                     PM25AverageVal_2 = AveragePM2_2 / (AvgCount_2)
                     PM10AverageVal_2 = AveragePM10_2 / (AvgCount_2)
@@ -558,8 +558,7 @@ ExitSub:
                     AutoSaveCount_2 = 0
                     Minutecounter_2 = 0
                     If Auto_Save Then
-                        SaveSensorDataS2()
-                        ClearData_2_OnSave()
+                        If SaveSensorDataS2() Then ClearData_2_OnSave()
                         SaveSettings()
                     End If
                     TimeRunning_2 = 0

@@ -329,8 +329,7 @@ BuffError:
                 AutoSaveCount_3 = 0
                 Minutecounter_3 = 0
                 If Auto_Save = True Then
-                    SaveSensorDataS3()
-                    ClearData_3_OnSave()
+                    If SaveSensorDataS3() Then ClearData_3_OnSave()
                     SaveSettings()
                 End If
             End If
@@ -338,7 +337,7 @@ BuffError:
             Exit Sub
         Else
             'AVERAGED DATA
-            If TIME_IS_UP_3 = 1 Then
+            If TIME_IS_UP_3 = 1 And AvgCount_3 <> 0 Then
                 If AvgCount_3 <> 0 Then  ' we have data
                     'watch out for divide by zerro
                     PM25AverageVal_3 = AveragePM2_3 / AvgCount_3
@@ -374,8 +373,7 @@ BuffError:
                     AutoSaveCount_3 = 0
                     Minutecounter_3 = 0
                     If Auto_Save = True Then
-                        SaveSensorDataS3()
-                        ClearData_3_OnSave()
+                        If SaveSensorDataS3() Then ClearData_3_OnSave()
                         SaveSettings()
                     End If
                     TimeRunning_3 = 0
@@ -383,7 +381,7 @@ BuffError:
                 TIME_IS_UP_3 = 0
             Else
                 ' The frame that arrives on the tick closes the average and is not itself added to
-                ' it.
+                ' it, unless none has been added since the last one: then it is added here.
                 AvgCount_3 += 1
                 AveragePM2_3 = AveragePM2_3 + ConcPM2_5_CF1_3
                 AveragePM10_3 = AveragePM10_3 + ConcPM10_0_CF1_3

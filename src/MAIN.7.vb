@@ -131,8 +131,7 @@ Partial Public Class MAIN
             AutoSaveCount_4 = 0
             Minutecounter_4 = 0
             If Auto_Save = True Then
-                Call SaveSensorDataS4()
-                ClearData_4_OnSave()
+                If SaveSensorDataS4() Then ClearData_4_OnSave()
                 Call SaveSettings()
             End If
 AUTO_SAVE_ALL_DONE:
@@ -140,7 +139,7 @@ AUTO_SAVE_ALL_DONE:
             Exit Sub
         End If
 
-        If TIME_IS_UP_4 = 1 Then
+        If TIME_IS_UP_4 = 1 And AvgCount_4 <> 0 Then
             If (AvgCount_4 <> 0) Then   'store Average.
                 ' Assigning to an Integer rounds to even, e.g. 7 / 2 = 3.5 stores 4.
                 PM25AverageVal_4 = (AveragePM2_4 / AvgCount_4)
@@ -169,8 +168,7 @@ AUTO_SAVE_ALL_DONE:
             AutoSaveCount_4 = 0
             Minutecounter_4 = 0
             If Auto_Save = True Then
-                Call SaveSensorDataS4()
-                ClearData_4_OnSave()
+                If SaveSensorDataS4() Then ClearData_4_OnSave()
                 Call SaveSettings()
             End If
             TimeRunning_4 = 0

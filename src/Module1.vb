@@ -906,7 +906,7 @@ Module Module1
 
 #End Region
 
-    Public Sub SaveSensorDataS1()
+    Public Function SaveSensorDataS1() As Boolean
         On Error GoTo SaveDataErr_1
         Dim H As String
         Dim M As String
@@ -946,10 +946,11 @@ Module Module1
         save_pt = "DATA_" & Mid(Date_This, 7, 4) & "\"
 
         ' MkDir raises an error when the folder already exists. Errors are ignored for that one
-        ' call, and the error handler is restored right after. The folder is named without the
-        ' trailing backslash, which Mono would keep as part of the name.
+        ' call, and the error handler is restored right after. The folder is made under AppPath,
+        ' where the file is opened, and named without the trailing backslash, which Mono would
+        ' keep as part of the name.
         On Error Resume Next
-        MkDir(Left(save_pt, Len(save_pt) - 1))
+        MkDir(AppPath & Left(save_pt, Len(save_pt) - 1))
         On Error GoTo SaveDataErr_1
 
         ' This StreamWriter constructor replaces any file already at the path. Names only resolve
@@ -997,19 +998,20 @@ Out:
 
         Next i
         file.Close()
-        Exit Sub
-' Any failure while opening or writing ends here with a message box. Resume Next lets Close run
-' even when the writer was never created.
+        SaveSensorDataS1 = True
+        Exit Function
+' Any failure while opening or writing ends here with a message box and returns False, so the
+' callers keep the log. Resume Next lets Close run even when the writer was never created.
 SaveDataErr_1:
         MsgBox("SaveData_1 " & Err.Description)
         On Error Resume Next
         file.Close()
 
-    End Sub
+    End Function
     ''' <summary>
     ''' Same file layout and naming as SaveSensorDataS1, for sensor 2's fields with suffix S2.
     ''' </summary>
-    Public Sub SaveSensorDataS2()
+    Public Function SaveSensorDataS2() As Boolean
         On Error GoTo SaveDataErr_2
         Dim H As String
         Dim M As String
@@ -1041,7 +1043,7 @@ SaveDataErr_1:
         save_pt = "DATA_" & Mid(Date_This, 7, 4) & "\"
 
         On Error Resume Next
-        MkDir(Left(save_pt, Len(save_pt) - 1))
+        MkDir(AppPath & Left(save_pt, Len(save_pt) - 1))
         On Error GoTo SaveDataErr_2
 
         file = New System.IO.StreamWriter(AppPath & save_pt & Fn)
@@ -1078,17 +1080,18 @@ Out:
 
         Next i
         file.Close()
-        Exit Sub
+        SaveSensorDataS2 = True
+        Exit Function
 SaveDataErr_2:
         MsgBox("SaveData_2 " & Err.Description)
         On Error Resume Next
         file.Close()
 
-    End Sub
+    End Function
     ''' <summary>
     ''' Same file layout and naming as SaveSensorDataS1, for sensor 3's fields with suffix S3.
     ''' </summary>
-    Public Sub SaveSensorDataS3()
+    Public Function SaveSensorDataS3() As Boolean
 
         On Error GoTo SaveDataErr_3
         Dim H As String
@@ -1121,7 +1124,7 @@ SaveDataErr_2:
         save_pt = "DATA_" & Mid(Date_This, 7, 4) & "\"
 
         On Error Resume Next
-        MkDir(Left(save_pt, Len(save_pt) - 1))
+        MkDir(AppPath & Left(save_pt, Len(save_pt) - 1))
         On Error GoTo SaveDataErr_3
 
         file = New System.IO.StreamWriter(AppPath & save_pt & Fn)
@@ -1158,17 +1161,18 @@ Out:
 
         Next i
         file.Close()
-        Exit Sub
+        SaveSensorDataS3 = True
+        Exit Function
 SaveDataErr_3:
         MsgBox("SaveData_3 " & Err.Description)
         On Error Resume Next
         file.Close()
 
-    End Sub
+    End Function
     ''' <summary>
     ''' Same file layout and naming as SaveSensorDataS1, for sensor 4's fields with suffix S4.
     ''' </summary>
-    Public Sub SaveSensorDataS4()
+    Public Function SaveSensorDataS4() As Boolean
         On Error GoTo SaveDataErr_4
         Dim H As String
         Dim M As String
@@ -1200,7 +1204,7 @@ SaveDataErr_3:
         save_pt = "DATA_" & Mid(Date_This, 7, 4) & "\"
 
         On Error Resume Next
-        MkDir(Left(save_pt, Len(save_pt) - 1))
+        MkDir(AppPath & Left(save_pt, Len(save_pt) - 1))
         On Error GoTo SaveDataErr_4
 
         file = New System.IO.StreamWriter(AppPath & save_pt & Fn)
@@ -1237,14 +1241,15 @@ Out:
 
         Next i
         file.Close()
-        Exit Sub
+        SaveSensorDataS4 = True
+        Exit Function
 SaveDataErr_4:
         MsgBox("SaveData_4 " & Err.Description)
         On Error Resume Next
         file.Close()
 
 
-    End Sub
+    End Function
 
 
     ''' <summary>

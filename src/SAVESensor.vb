@@ -24,8 +24,8 @@ Public Class SAVESensor
         If LogDataCount_4 > 2 Then ButPort4.BackColor = Color.LightCoral
     End Sub
     ''' <summary>
-    ''' Values of Thisset other than 1 to 4, or a sensor with 2 or fewer readings, do nothing and
-    ''' leave DataSaved unchanged.
+    ''' Values of Thisset other than 1 to 4, a sensor with 2 or fewer readings, or a save that
+    ''' fails do nothing more and leave DataSaved unchanged.
     ''' </summary>
     Private Sub SaveThisData(ByVal Thisset As Integer)
         On Error Resume Next
@@ -33,15 +33,15 @@ Public Class SAVESensor
         Select Case Thisset
             Case 1
                 If LogDataCount_1 > 2 Then
-                    MAIN.SaveSensor1()
+                    If Not MAIN.SaveSensor1() Then Exit Sub
                     ButPort1.BackColor = Color.LightSteelBlue
                     DataSaved = True
                 End If
             Case 2
                 If LogDataCount_2 > 2 Then
-                    SaveSensorDataS2()
-                    ' The resets follow the save so SaveSensorDataS2 runs before any of these
-                    ' values change.
+                    If Not SaveSensorDataS2() Then Exit Sub
+                    ' The resets follow a save that succeeded, so SaveSensorDataS2 runs before
+                    ' any of these values change and a failed save leaves them and the log.
                     MaxPM10_2 = 0
                     MaxPM25_2 = 0
                     MinPM10_2 = 100
@@ -58,7 +58,7 @@ Public Class SAVESensor
                 End If
             Case 3
                 If LogDataCount_3 > 2 Then
-                    SaveSensorDataS3()
+                    If Not SaveSensorDataS3() Then Exit Sub
                     MaxPM10_3 = 0
                     MaxPM25_3 = 0
                     MinPM10_3 = 100
@@ -73,7 +73,7 @@ Public Class SAVESensor
                 End If
             Case 4
                 If LogDataCount_4 > 2 Then
-                    SaveSensorDataS4()
+                    If Not SaveSensorDataS4() Then Exit Sub
                     MaxPM10_4 = 0
                     MaxPM25_4 = 0
                     MinPM10_4 = 100

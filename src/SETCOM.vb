@@ -87,11 +87,11 @@ Public Class SetCOM
         ' 275 = 325.
         COMMWinOpen = True
         If SetComLeft > (MainLeft + (MainWidth / 2)) Then
-            SetComTop = ((MainTop + MainHeight) / 2) - (SetComHeight / 2)
+            SetComTop = (MainTop + (MainHeight / 2)) - (SetComHeight / 2)
             SetComLeft = (MainLeft + (MainWidth / 2.4)) - (SetComWidth / 2)
         End If
         If SetComLeft < MainLeft Then
-            SetComTop = ((MainTop + MainHeight) / 2) - (SetComHeight / 2)
+            SetComTop = (MainTop + (MainHeight / 2)) - (SetComHeight / 2)
             SetComLeft = (MainLeft + (MainWidth / 2.4)) - (SetComWidth / 2)
         End If
 

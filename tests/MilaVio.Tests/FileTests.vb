@@ -34,6 +34,7 @@ Public Class FileTests
                 Assert.Equal(6.0, Field(Form, "StartRecordOffset"))
                 Form.ButtonSCROLL.PerformClick()             ' a second click goes back to the start
                 Assert.Equal(0.0, Field(Form, "StartRecordOffset"))
+                Assert.Equal(11, Form.HScrollBar.Maximum)    ' still within the file
                 ScrollTo(4)
                 Form.ButtonSpan.PerformClick()
                 ScrollTo(9)

@@ -39,6 +39,17 @@ Public Module Ui
             End Function)
     End Sub
 
+    ''' <summary>Runs Work on the UI thread and closes the message box that it must show.</summary>
+    Public Sub RunPastMessageBox(ByVal Work As Action)
+        Dim Call_ As IAsyncResult = Invoker.BeginInvoke(Work)
+        Dim Box As Func(Of Form) = Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(Open) Open.Modal)
+        ' The box's own message loop runs these calls.
+        Assert.True(WaitFor(Function() Box() IsNot Nothing), "no message box")
+        Run(Sub() Box().Close())
+        If Not Call_.AsyncWaitHandle.WaitOne(30000) Then Throw New TimeoutException("the UI thread is blocked")
+        Invoker.EndInvoke(Call_)
+    End Sub
+
     Public Function WaitFor(ByVal Condition As Func(Of Boolean), Optional ByVal Seconds As Integer = 10) As Boolean
         Dim Deadline As Date = Date.Now.AddSeconds(Seconds)
         Do
@@ -119,8 +130,9 @@ Public MustInherit Class ProgramTest
 
     Protected Shared ReadOnly Folder As String = AppPath.TrimEnd("\"c)
 
-    ''' <summary>Each test starts as a new run of the program would: Module1 anew, no Cht.ini, no logs.</summary>
+    ''' <summary>Each test starts as a new run of the program would: from its folder, Module1 anew, no Cht.ini, no logs.</summary>
     Protected Sub New()
+        Directory.SetCurrentDirectory(Folder)
         For Each Shared_ As FieldInfo In GetType(Module1).GetFields(BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static)
             If Not Shared_.IsLiteral Then Shared_.SetValue(Nothing, Nothing)
         Next

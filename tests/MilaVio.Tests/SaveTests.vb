@@ -4,11 +4,17 @@ Imports MilaVio
 Public Class SaveTests
     Inherits ProgramTest
 
-    ''' <summary>Sensor 1 has five readings, so its file ends on a line of one pair.</summary>
+    ''' <summary>
+    ''' Sensor 1 has five readings, so its file ends on a line of one pair. The program runs from
+    ''' another folder, and sensor 1's first save fails: a file stands where its folder goes.
+    ''' </summary>
     <Fact>
     Public Sub SaveWritesTheLogsOfSensors1And3AndFileOpensThemBack()
+        Dim Blocker As String = Path.Combine(Folder, "DATA_" & Now.Year)
         StartMain()
+        Directory.SetCurrentDirectory(Path.GetTempPath())
         Run(Sub()
+                ClearGraph_Save = True
                 LogDataCount_1 = 5
                 DataPM25_1 = {1, 2, 3, 4, 5, 99}.Concat(DataPM25_1.Skip(6)).ToArray()
                 DataPM10_1 = {11, 12, 13, 14, 15, 99}.Concat(DataPM10_1.Skip(6)).ToArray()
@@ -18,7 +24,16 @@ Public Class SaveTests
                 DataPM25_3(0) = 30 : DataPM25_3(1) = 31 : DataPM25_3(2) = 32 : DataPM25_3(3) = 33
                 DataPM10_3(0) = 40 : DataPM10_3(1) = 41 : DataPM10_3(2) = 42 : DataPM10_3(3) = 43
                 Form.ButSave.PerformClick()
-                Dim Window As SAVESensor = Global.MilaVio.My.MyProject.Forms.SAVESensor
+            End Sub)
+        Dim Window As SAVESensor = Run(Function() Global.MilaVio.My.MyProject.Forms.SAVESensor)
+        File.WriteAllText(Blocker, "")
+        Try
+            RunPastMessageBox(Sub() Window.ButPort1.PerformClick())
+        Finally
+            File.Delete(Blocker)
+        End Try
+        Run(Sub()
+                Assert.Equal({5, Color.LightCoral.ToArgb()}, {LogDataCount_1, Window.ButPort1.BackColor.ToArgb()})
                 Window.ButPort1.PerformClick()
                 Window.ButPort3.PerformClick()
                 Assert.Equal(0, LogDataCount_3)
