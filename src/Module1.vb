@@ -1001,9 +1001,12 @@ Out:
         SaveSensorDataS1 = True
         Exit Function
 ' Any failure while opening or writing ends here with a message box and returns False, so the
-' callers keep the log. Resume Next lets Close run even when the writer was never created.
+' callers keep the log. Resume ends the handler, which lets Resume Next take effect, so Close
+' runs even when the writer was never created and the error stays here.
 SaveDataErr_1:
         MsgBox("SaveData_1 " & Err.Description)
+        Resume SaveDataClose_1
+SaveDataClose_1:
         On Error Resume Next
         file.Close()
 
@@ -1084,6 +1087,8 @@ Out:
         Exit Function
 SaveDataErr_2:
         MsgBox("SaveData_2 " & Err.Description)
+        Resume SaveDataClose_2
+SaveDataClose_2:
         On Error Resume Next
         file.Close()
 
@@ -1165,6 +1170,8 @@ Out:
         Exit Function
 SaveDataErr_3:
         MsgBox("SaveData_3 " & Err.Description)
+        Resume SaveDataClose_3
+SaveDataClose_3:
         On Error Resume Next
         file.Close()
 
@@ -1245,6 +1252,8 @@ Out:
         Exit Function
 SaveDataErr_4:
         MsgBox("SaveData_4 " & Err.Description)
+        Resume SaveDataClose_4
+SaveDataClose_4:
         On Error Resume Next
         file.Close()
 

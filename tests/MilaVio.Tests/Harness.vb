@@ -129,6 +129,8 @@ Public MustInherit Class ProgramTest
     Implements IDisposable
 
     Protected Shared ReadOnly Folder As String = AppPath.TrimEnd("\"c)
+    ''' <summary>A file made here stands where the saves' DATA_yyyy folder goes, so they fail.</summary>
+    Protected Shared ReadOnly Blocker As String = Path.Combine(Folder, "DATA_" & Now.Year)
 
     ''' <summary>Each test starts as a new run of the program would: from its folder, Module1 anew, no Cht.ini, no logs.</summary>
     Protected Sub New()
@@ -141,6 +143,7 @@ Public MustInherit Class ProgramTest
         For Each Saved As String In Directory.GetDirectories(Folder, "DATA_*")
             Directory.Delete(Saved, True)
         Next
+        File.Delete(Blocker)
     End Sub
 
     ''' <summary>Shows MAIN as My.Application does; its Load reads Cht.ini and opens the ports.</summary>
@@ -187,6 +190,13 @@ Public MustInherit Class ProgramTest
         Send(Sensor, Frame(Values))
         Assert.True(WaitFor(Function() Field(Form, "GotData_" & Sensor)), "frame not received")
         Run(Sub() Invoke(Form, "TimerDataDecode_Tick", Nothing, EventArgs.Empty))
+    End Sub
+
+    ''' <summary>Deliver, for a frame whose decoding shows a message box.</summary>
+    Protected Sub DeliverPastMessageBox(ByVal Sensor As Integer, ParamArray Values As Integer())
+        Send(Sensor, Frame(Values))
+        Assert.True(WaitFor(Function() Field(Form, "GotData_" & Sensor)), "frame not received")
+        RunPastMessageBox(Sub() Invoke(Form, "TimerDataDecode_Tick", Nothing, EventArgs.Empty))
     End Sub
 
     Protected Sub Tick(Optional ByVal Count As Integer = 1)

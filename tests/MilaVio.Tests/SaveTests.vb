@@ -10,7 +10,6 @@ Public Class SaveTests
     ''' </summary>
     <Fact>
     Public Sub SaveWritesTheLogsOfSensors1And3AndFileOpensThemBack()
-        Dim Blocker As String = Path.Combine(Folder, "DATA_" & Now.Year)
         StartMain()
         Directory.SetCurrentDirectory(Path.GetTempPath())
         Run(Sub()
@@ -27,11 +26,8 @@ Public Class SaveTests
             End Sub)
         Dim Window As SAVESensor = Run(Function() Global.MilaVio.My.MyProject.Forms.SAVESensor)
         File.WriteAllText(Blocker, "")
-        Try
-            RunPastMessageBox(Sub() Window.ButPort1.PerformClick())
-        Finally
-            File.Delete(Blocker)
-        End Try
+        RunPastMessageBox(Sub() Window.ButPort1.PerformClick())
+        File.Delete(Blocker)
         Run(Sub()
                 Assert.Equal({5, Color.LightCoral.ToArgb()}, {LogDataCount_1, Window.ButPort1.BackColor.ToArgb()})
                 Window.ButPort1.PerformClick()
@@ -49,16 +45,25 @@ Public Class SaveTests
             End Sub)
     End Sub
 
+    ''' <summary>The first save fails, and the log stays for the next one.</summary>
     <Fact>
     Public Sub AutoSaveSavesTheLogWithTheReadingThatReachesSaveEveryXHours()
         StartWithSensors(1)
-        Run(Sub() AutoSaveCount_1 = SaveEveryX * 60)
+        Run(Sub()
+                AutoSaveCount_1 = SaveEveryX * 60
+                ClearGraph_Save = True
+            End Sub)
         Deliver(1, Reading(12, 18))
         Tick()
         Assert.Empty(Directory.GetDirectories(Folder, "DATA_*"))
-        Deliver(1, Reading(13, 19))
-        Assert.Equal("13,19", File.ReadLines(SavedFile(1)).Last())
-        Run(Sub() Assert.Equal(0, AutoSaveCount_1))
+        File.WriteAllText(Blocker, "")
+        DeliverPastMessageBox(1, Reading(13, 19))
+        File.Delete(Blocker)
+        Run(Sub() AutoSaveCount_1 = SaveEveryX * 60)
+        Tick()
+        Deliver(1, Reading(14, 20))
+        Assert.Equal("13,19-14,20", File.ReadLines(SavedFile(1)).Last())
+        Run(Sub() Assert.Equal({0, 0}, {AutoSaveCount_1, LogDataCount_1}))
     End Sub
 
     ''' <summary>Zero Sensors 2, 3, 4 on save is on by default.</summary>
