@@ -1001,8 +1001,8 @@ Out:
         SaveSensorDataS1 = True
         Exit Function
 ' Any failure while opening or writing ends here with a message box and returns False, so the
-' callers keep the log. Resume ends the handler, which lets Resume Next take effect, so Close
-' runs even when the writer was never created and the error stays here.
+' callers keep the log. Resume leaves the handler first, so that On Error Resume Next also covers
+' Close, which fails when the writer was never created.
 SaveDataErr_1:
         MsgBox("SaveData_1 " & Err.Description)
         Resume SaveDataClose_1
