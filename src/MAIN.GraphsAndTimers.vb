@@ -18,7 +18,7 @@ Partial Public Class MAIN
         If AQI_LT_Open = True Then
             AQI8AVG.Close()
         End If
-        SelectButton(2)
+        SelectButton(ThisButton.Full)
         DoFileFull(True)
     End Sub
 
@@ -52,14 +52,13 @@ Partial Public Class MAIN
         ' The full view shows every record, starting from the first one.
         Scale_Span = StartRecordOffset + TotalRecords
 
-        ' In span mode (1) the scroll bar holds the span; in scroll mode (3) it holds the start
-        ' offset.
+        ' In span mode the scroll bar holds the span; in scroll mode it holds the start offset.
         Select Case ButtonPushed
-            Case 1
+            Case ThisButton.Span
                 HScrollBar.Maximum = TotalRecords
                 HScrollBar.Value = Scale_Span
                 TimeStamp = Scale_Span
-            Case 3
+            Case ThisButton.Scroll
                 HScrollBar.Maximum = TotalRecords
                 HScrollBar.Value = StartRecordOffset
                 TimeStamp = StartRecordOffset
@@ -172,7 +171,7 @@ Partial Public Class MAIN
         If DoLive = True Then Change2FileGraph()
         ' A second click in span mode sets the span back to the whole file. The first click only
         ' switches to span mode.
-        If ButtonPushed = 1 Then    'this button clear all values back to defaults.
+        If ButtonPushed = ThisButton.Span Then    'this button clear all values back to defaults.
             SelectButton(ButtonPushed)
             If Scale_Span = TotalRecords Then Exit Sub
             Scale_Span = TotalRecords
@@ -183,7 +182,7 @@ Partial Public Class MAIN
             DrawFileGraph()
             UpdateScale()
         Else
-            ButtonPushed = 1
+            ButtonPushed = ThisButton.Span
             SelectButton(ButtonPushed)
             HScrollBar.SmallChange = 1
             HScrollBar.Maximum = TotalRecords
@@ -196,7 +195,7 @@ Partial Public Class MAIN
         If DoLive = True Then Change2FileGraph()
         ' A second click in scroll mode jumps back to the start of the file. The first click only
         ' switches to scroll mode.
-        If ButtonPushed = 3 Then    'this button jupms to the begining of scroll.
+        If ButtonPushed = ThisButton.Scroll Then    'this button jupms to the begining of scroll.
             If HScrollBar.Value = 0 Then Exit Sub
             ButtonChanged = True
             StartRecordOffset = 0 'start of the file.
@@ -207,7 +206,7 @@ Partial Public Class MAIN
             DrawFileGraph()
             UpdateScale()
         Else
-            ButtonPushed = 3
+            ButtonPushed = ThisButton.Scroll
             SelectButton(ButtonPushed)
             ' Limiting the maximum to TotalRecords - Scale_Span keeps offset + span within the
             ' file.
@@ -243,7 +242,7 @@ Err_Sub:
         On Error Resume Next
         If DoLive Then Exit Sub
         Select Case ButtonPushed
-            Case 1
+            Case ThisButton.Span
                 ' A span that would run past the end of the file is refused, and the pending
                 ' redraw and its count are cleared.
                 If StartRecordOffset + HScrollBar.Value > TotalRecords Then
@@ -253,7 +252,7 @@ Err_Sub:
                 End If
 
                 Scale_Span = HScrollBar.Value
-            Case 3
+            Case ThisButton.Scroll
                 StartRecordOffset = HScrollBar.Value
         End Select
         fg = 0
@@ -343,7 +342,7 @@ SkipStateChange:
         If DrawLive = True Then
             DrawLive = False
             SetLive()
-            SelectButton(4)
+            SelectButton(ThisButton.Live)
         End If
 
         If DoLive Then Exit Sub
@@ -365,12 +364,12 @@ SkipStateChange:
             bcheck = False
         Else
             SetCOM.Show()
-            SelectButton(2)
+            SelectButton(ThisButton.Full)
             Exit Sub
         End If
 
         SetLive()
-        SelectButton(4)
+        SelectButton(ThisButton.Live)
     End Sub
 
     Private Sub SetSampleRate()
@@ -510,10 +509,10 @@ SkipStateChange:
             If DoLive = False Then
                 SetLive()
                 DoLive = True
-                SelectButton(4)
+                SelectButton(ThisButton.Live)
             End If
             DataON = True
-            SelectButton(5)
+            SelectButton(ThisButton.Data)
             If Port_1_open = True Then
                 DataDisplay_S1.Show()
                 ComNorOpen = False
@@ -534,7 +533,7 @@ SkipStateChange:
             ' instead.
             If ComNorOpen = True Then
                 SetCOM.Show()
-                SelectButton(2)
+                SelectButton(ThisButton.Full)
             End If
         End If
         Me.Focus()
@@ -545,7 +544,7 @@ SkipStateChange:
         If DoLive = False Then
             SetLive()
             DoLive = True
-            SelectButton(4)
+            SelectButton(ThisButton.Live)
         End If
 
         ' Opening the AQI window closes the data panels, the reverse of ButtonData_Click.

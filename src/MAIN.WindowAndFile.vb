@@ -377,9 +377,9 @@ L0:
     End Sub
 
     ''' <summary>
-    ''' Resets every mode button to its idle color, then highlights the ones for the given code: 1
-    ''' span, 2 full, 3 scroll, 4 or 5 live. Any other code leaves them all idle. ButtonAQI and
-    ''' ButLED are not touched, and ButtonChanged is always set True.
+    ''' Resets every mode button to its idle color, then highlights the ones for the given
+    ''' ThisButton: Span, Full, Scroll, or Live or Data for live mode. Any other code leaves them
+    ''' all idle. ButtonAQI and ButLED are not touched, and ButtonChanged is always set True.
     ''' </summary>
     Private Sub SelectButton(ByVal but As Byte)
         On Error Resume Next
@@ -395,26 +395,26 @@ L0:
         ButSave.BackColor = Color.Silver
         ButtonFile.BackColor = Color.Silver
         Select Case but
-            Case 1
+            Case ThisButton.Span
                 ButtonSpan.BackColor = Color.LightCoral
                 ButtonFile.BackColor = Color.PowderBlue
-            Case 3
+            Case ThisButton.Scroll
                 ButtonSCROLL.BackColor = Color.LightCoral
                 ButtonFile.BackColor = Color.PowderBlue
-            Case 5
+            Case ThisButton.Data
                 ButtonData.BackColor = Color.PowderBlue
                 ButLive.BackColor = Color.LightCoral
                 ButSave.BackColor = Color.Pink
                 ButtonFile.BackColor = Color.Silver
                 ' Live modes also replace the window title, which OpenFile sets to the file path.
                 Me.Text = "LIVE DATA GRAPH"
-            Case 4
+            Case ThisButton.Live
                 ButLive.BackColor = Color.LightCoral
                 ButSave.BackColor = Color.Pink
                 ButtonFile.BackColor = Color.Silver
                 ButtonData.BackColor = Color.PowderBlue
                 Me.Text = "LIVE DATA GRAPH"
-            Case 2
+            Case ThisButton.Full
                 ButtonFULL.BackColor = Color.LightCoral
                 ButtonFile.BackColor = Color.PowderBlue
         End Select
@@ -595,7 +595,7 @@ L0:
         VScale = VScale + 3
         InitalVscale = VScale
 
-        ButtonPushed = 1
+        ButtonPushed = ThisButton.Span
         Call SelectButton(ButtonPushed)
 
         StartRecordOffset = 0

@@ -213,7 +213,7 @@ Partial Public Class MAIN
     Private WeClosing As Boolean = False
 
     Private TimeInfoMoved As Boolean = False
-    Private ButtonPushed As Byte = 3
+    Private ButtonPushed As Byte = ThisButton.Scroll
 
     ''' <summary>
     ''' The Alias picks the ANSI entry point, so the string arguments are marshalled as ANSI text.
