@@ -80,7 +80,7 @@ Partial Public Class MAIN
         Sensor4LTP10 = Sensor4LTP10 + ConcPM10_0_CF1_4
         Sensor4LTcount = Sensor4LTcount + 1
         ' Past 26000 entries the log is saved and force-cleared, and this reading is not logged.
-        If LogDataCount_4 > 26000 Then
+        If LogDataCount_4 > MaxHist Then
             Call SaveSensorDataS4()
             ClearData_4_OnSave(True)
             Call SaveSettings()

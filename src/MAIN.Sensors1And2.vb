@@ -112,7 +112,7 @@ Partial Public Class MAIN
         Sensor1LTcount = Sensor1LTcount + 1
         ' Once the log passes 26000 points it is saved and cleared. The reading that triggers this
         ' counts in the long-term totals but is not logged or shown.
-        If LogDataCount_1 > 26000 Then
+        If LogDataCount_1 > MaxHist Then
             SaveSensorDataS1()
             LOG_Start_1 = ""
             Date_Start_1 = ""
@@ -474,7 +474,7 @@ ExitSub:
         Sensor2LTP10 = Sensor2LTP10 + ConcPM10_0_CF1_2
         Sensor2LTcount = Sensor2LTcount + 1
         ' ForceClear clears the log whether or not ZeroSensors234 is set.
-        If LogDataCount_2 > 26000 Then
+        If LogDataCount_2 > MaxHist Then
             SaveSensorDataS2()
             ClearData_2_OnSave(True)
             SaveSettings()

@@ -264,7 +264,7 @@ BuffError:
 
         'SAVE THE DATA then restart - the tablet is starting to slow up
         ' so we need to restart and empty the buffers etc
-        If LogDataCount_3 > 26000 Then
+        If LogDataCount_3 > MaxHist Then
             ' The frame that reaches this limit is not logged or shown. The forced clear sets
             ' LogDataCount_3 back to 0 before the next store.
             SaveSensorDataS3() 'Save the current data

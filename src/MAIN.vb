@@ -29,11 +29,11 @@ Partial Public Class MAIN
     Private Startup As Boolean = True
 
     ''' <summary>
-    ''' A VB bound of 26000 gives 26001 elements, indices 0 to 26000, in both the PM2.5 and PM10
-    ''' arrays.
+    ''' A VB bound of MaxHist gives MaxHist + 1 elements, indices 0 to MaxHist, in both the PM2.5
+    ''' and PM10 arrays.
     ''' </summary>
-    Private PM25_1(26000) As Integer            ' Array for PM2.5 Data
-    Private PM10_1(26000) As Integer            ' Array for PM10 Data
+    Private PM25_1(MaxHist) As Integer            ' Array for PM2.5 Data
+    Private PM10_1(MaxHist) As Integer            ' Array for PM10 Data
 
     'Serial Comm Variables
     Private RXBuffer_1(80) As Byte
