@@ -25,9 +25,6 @@ Partial Public Class MAIN
     Private Sub DoFileFull(Optional Redo As Boolean = False)
         On Error Resume Next
         Dim Xcount As Byte = 0
-        Dim Message As String = ""
-        Dim TimeStamp As Double
-        Dim Redraw As Boolean = False
         ' DoLive must already be False here, which is why Change2FileGraph clears it before
         ' calling this.
         If DoLive = True Then Exit Sub
@@ -43,7 +40,6 @@ Partial Public Class MAIN
         ' When all three are at their defaults the view is already full, so nothing is redrawn
         ' unless Redo forces it.
         If Xcount = 3 Then
-            If Redraw = True Then VbarValueChaged = True
             If Redo = False Then Exit Sub
         End If
 
@@ -57,11 +53,9 @@ Partial Public Class MAIN
             Case ThisButton.Span
                 HScrollBar.Maximum = TotalRecords
                 HScrollBar.Value = Scale_Span
-                TimeStamp = Scale_Span
             Case ThisButton.Scroll
                 HScrollBar.Maximum = TotalRecords
                 HScrollBar.Value = StartRecordOffset
-                TimeStamp = StartRecordOffset
         End Select
         ' Setting HScrollBar.Value above raises ValueChanged. This flag tells Timer1 to drop that
         ' pending redraw, because this routine draws directly.
@@ -226,9 +220,8 @@ Partial Public Class MAIN
         Dim MyDoc As String = AppPath & "PMS7003 display.pdf"
         ' Empty, not Nothing: Mono's marshalling of these ByVal String arguments throws on Nothing.
         Dim WindowHandle As String = ""
-        Dim ApiVar As Integer
         VHandle = GetDesktopWindow()
-        ApiVar = ShellExecute(VHandle, "Open", MyDoc, WindowHandle, 0, SW_SHOWNORMAL)
+        ShellExecute(VHandle, "Open", MyDoc, WindowHandle, 0, SW_SHOWNORMAL)
         Exit Sub
 Err_Sub:
         MsgBox(Err.Description)
@@ -356,13 +349,10 @@ SkipStateChange:
 
     Private Sub ButLive_Click(sender As Object, e As EventArgs) Handles ButLive.Click
         On Error Resume Next
-        Dim bcheck As Boolean = True
 
         ' Live mode needs port 1 open; otherwise the COM settings window is shown and the file
         ' button stays selected.
-        If Port_1_open = True Then
-            bcheck = False
-        Else
+        If Port_1_open = False Then
             SetCOM.Show()
             SelectButton(ThisButton.Full)
             Exit Sub
@@ -468,7 +458,7 @@ SkipStateChange:
 
     Private Sub UpdateLiveGraph() 'live only (Not FULL graph)
         On Error Resume Next
-        Dim g1, i As Integer
+        Dim i As Integer
         Dim XPos, XPosA, YValA, YValB As Integer
         Dim gr As Graphics
         If SettingLive = True Then Exit Sub
@@ -478,14 +468,13 @@ SkipStateChange:
         ' The drawing is incremental. Only segments from ScaleLastPos up to the newest sample are
         ' added, and sample index i maps straight to x with no scrolling.
         For i = ScaleLastPos To LogDataCount_1 - 1
-            g1 = i
             XPos = Gmargin + (Gwidth / LiveScale_Span) * (i - 1)
             XPosA = Gmargin + (Gwidth / LiveScale_Span) * (i)
-            YValA = Gheight - (DataPM25_1(g1 - 1) / LiveVscale) * Gheight
-            YValB = Gheight - (DataPM25_1(g1) / LiveVscale) * Gheight
+            YValA = Gheight - (DataPM25_1(i - 1) / LiveVscale) * Gheight
+            YValB = Gheight - (DataPM25_1(i) / LiveVscale) * Gheight
             gr.DrawLine(penA, XPos, YValA, XPosA, YValB)
-            YValA = Gheight - (DataPM10_1(g1 - 1) / LiveVscale) * Gheight
-            YValB = Gheight - (DataPM10_1(g1) / LiveVscale) * Gheight
+            YValA = Gheight - (DataPM10_1(i - 1) / LiveVscale) * Gheight
+            YValB = Gheight - (DataPM10_1(i) / LiveVscale) * Gheight
             gr.DrawLine(penB, XPos, YValA, XPosA, YValB)
         Next 'draw graph
         ScaleLastPos = LogDataCount_1

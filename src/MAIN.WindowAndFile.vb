@@ -28,9 +28,9 @@ Partial Public Class MAIN
             Dim sr As IO.StreamReader = _
                New IO.StreamReader(AppPath + filename)
 
-            ' Read the top value from the file and get the value. 
-            Dim temp As String = sr.ReadLine()
             ' The first line holds the directory and is read only to step past it.
+            sr.ReadLine()
+            ' Read the top value from the file and get the value. 
             Dim Slt As Integer = Val(sr.ReadLine)
             Dim Sll As Integer = Val(sr.ReadLine)
             Dim Slw As Integer = Val(sr.ReadLine)
@@ -270,16 +270,13 @@ L0:
         Gmargin = Me.Width / 15
         Gheight = Me.Height - 120   'Allow space for buttons below and the slider on top
         Gwidth = Me.Width - (Me.Width / 5)
-        Dim BS, BST, BH, BHT, BW, BL, BLT, TempH As Double
-        Dim TF As Integer
+        Dim BS, BST, BH, BW, BL As Double
 
         BS = Me.Height / 90 'size between buttons V
         BST = Me.Height / 60 'top of 1rst button
         BW = Me.Width / 14 'How wide the button is
         BH = Me.Height / 16 'How high the button is
         BL = Me.Width - (Me.Width / 10) 'start of all the buttons
-        BLT = Me.Width - (Me.Width / 10) 'start of all the buttons
-        TF = Me.Width - (Me.Width / 10) 'pos of the text on the button
 
         ' resize all the buttons first
 

@@ -911,15 +911,11 @@ Module Module1
         Dim H As String
         Dim M As String
         Dim S As String
-        Dim FileCount As Integer
 
         Dim file As System.IO.StreamWriter
         Dim Fn As String
-        Dim Time_Date As String
         Dim savedat As String
-        Dim dat As String
         Dim save_pt As String
-        Dim i25, i10 As Integer
         Dim Date_This As String
         Dim Time_This As String
         Dim i As Integer
@@ -1019,15 +1015,11 @@ SaveDataClose_1:
         Dim H As String
         Dim M As String
         Dim S As String
-        Dim FileCount As Integer
 
         Dim file As System.IO.StreamWriter
         Dim Fn As String
-        Dim Time_Date As String
         Dim savedat As String
-        Dim dat As String
         Dim save_pt As String
-        Dim i25, i10 As Integer
         Dim Date_This As String
         Dim Time_This As String
         Dim i As Integer
@@ -1102,15 +1094,11 @@ SaveDataClose_2:
         Dim H As String
         Dim M As String
         Dim S As String
-        Dim FileCount As Integer
 
         Dim file As System.IO.StreamWriter
         Dim Fn As String
-        Dim Time_Date As String
         Dim savedat As String
-        Dim dat As String
         Dim save_pt As String
-        Dim i25, i10 As Integer
         Dim Date_This As String
         Dim Time_This As String
         Dim i As Integer
@@ -1184,15 +1172,11 @@ SaveDataClose_3:
         Dim H As String
         Dim M As String
         Dim S As String
-        Dim FileCount As Integer
 
         Dim file As System.IO.StreamWriter
         Dim Fn As String
-        Dim Time_Date As String
         Dim savedat As String
-        Dim dat As String
         Dim save_pt As String
-        Dim i25, i10 As Integer
         Dim Date_This As String
         Dim Time_This As String
         Dim i As Integer

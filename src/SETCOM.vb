@@ -217,7 +217,6 @@ L0:
     ''' </summary>
     Public Sub OpenCOMMPort(ByVal PortNum As Integer)
         On Error GoTo L0
-        Dim PortIndex As Integer = 0
 
         ThisComPort = PortNum
         Select Case PortNum
