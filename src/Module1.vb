@@ -359,13 +359,12 @@ Module Module1
     ''' Turns one PM2.5 reading into sensor 1's AQI value and level (1 to 7) by linear interpolation
     ''' within its band. It then sets that sensor's PM2.5 colours and warning text.
     ''' </summary>
-    Public Sub CalcPM25_AQI_1(ByVal V25 As Integer)
+    Public Sub CalcPM25_AQI_1(ByVal PM25 As Integer)
 
         ' All updates are skipped while long-term AQI is being calculated and the long-term window
         ' is not open.
         If AQI_LT_Open = False Then If CalcLongTermAQI = True Then Exit Sub
 
-        Dim PM25 As Integer = V25
         ' Readings above 500 are clamped into the top band. A negative reading matches no Case, so
         ' the AQI value and level keep their previous values and the colours are set again from
         ' the old level.
@@ -405,11 +404,10 @@ Module Module1
     ''' <summary>
     ''' Same bands and formulas as CalcPM25_AQI_1, writing sensor 2's fields.
     ''' </summary>
-    Public Sub CalcPM25_AQI_2(ByVal V25 As Integer)
+    Public Sub CalcPM25_AQI_2(ByVal PM25 As Integer)
 
         If AQI_LT_Open = False Then If CalcLongTermAQI = True Then Exit Sub
 
-        Dim PM25 As Integer = V25
         If PM25 > 500 Then PM25 = 500
         Select Case PM25
             Case 0 To 12
@@ -446,11 +444,10 @@ Module Module1
     ''' <summary>
     ''' Same bands and formulas as CalcPM25_AQI_1, writing sensor 3's fields.
     ''' </summary>
-    Public Sub CalcPM25_AQI_3(ByVal V25 As Integer)
+    Public Sub CalcPM25_AQI_3(ByVal PM25 As Integer)
 
         If AQI_LT_Open = False Then If CalcLongTermAQI = True Then Exit Sub
 
-        Dim PM25 As Integer = V25
         If PM25 > 500 Then PM25 = 500
         Select Case PM25
             Case 0 To 12
@@ -488,11 +485,10 @@ Module Module1
     ''' <summary>
     ''' Same bands and formulas as CalcPM25_AQI_1, writing sensor 4's fields.
     ''' </summary>
-    Public Sub CalcPM25_AQI_4(ByVal V25 As Integer)
+    Public Sub CalcPM25_AQI_4(ByVal PM25 As Integer)
 
         If AQI_LT_Open = False Then If CalcLongTermAQI = True Then Exit Sub
 
-        Dim PM25 As Integer = V25
         If PM25 > 500 Then PM25 = 500
         Select Case PM25
             Case 0 To 12
@@ -536,11 +532,10 @@ Module Module1
     ''' Turns one PM10 reading into sensor 1's AQI value and level (1 to 7) by the same band
     ''' interpolation. It then sets that sensor's PM10 colours and warning text.
     ''' </summary>
-    Public Sub CalcPM10_AQI_1(ByVal V10 As Integer)
+    Public Sub CalcPM10_AQI_1(ByVal PM10 As Integer)
 
         If AQI_LT_Open = False Then If CalcLongTermAQI = True Then Exit Sub
 
-        Dim PM10 As Integer = V10
         ' Readings above 605 are clamped into the top band. A negative reading matches no Case and
         ' leaves the previous value and level in place.
         If PM10 > 605 Then PM10 = 605
@@ -579,11 +574,10 @@ Module Module1
     ''' <summary>
     ''' Same bands and formulas as CalcPM10_AQI_1, writing sensor 2's fields.
     ''' </summary>
-    Public Sub CalcPM10_AQI_2(ByVal V10 As Integer)
+    Public Sub CalcPM10_AQI_2(ByVal PM10 As Integer)
 
         If AQI_LT_Open = False Then If CalcLongTermAQI = True Then Exit Sub
 
-        Dim PM10 As Integer = V10
         If PM10 > 605 Then PM10 = 605
         Select Case PM10
             Case 0 To 55
@@ -620,11 +614,10 @@ Module Module1
     ''' <summary>
     ''' Same bands and formulas as CalcPM10_AQI_1, writing sensor 3's fields.
     ''' </summary>
-    Public Sub CalcPM10_AQI_3(ByVal V10 As Integer)
+    Public Sub CalcPM10_AQI_3(ByVal PM10 As Integer)
 
         If AQI_LT_Open = False Then If CalcLongTermAQI = True Then Exit Sub
 
-        Dim PM10 As Integer = V10
         If PM10 > 605 Then PM10 = 605
         Select Case PM10
             Case 0 To 55
@@ -661,11 +654,10 @@ Module Module1
     ''' <summary>
     ''' Same bands and formulas as CalcPM10_AQI_1, writing sensor 4's fields.
     ''' </summary>
-    Public Sub CalcPM10_AQI_4(ByVal V10 As Integer)
+    Public Sub CalcPM10_AQI_4(ByVal PM10 As Integer)
 
         If AQI_LT_Open = False Then If CalcLongTermAQI = True Then Exit Sub
 
-        Dim PM10 As Integer = V10
         If PM10 > 605 Then PM10 = 605
         Select Case PM10
             Case 0 To 55
@@ -765,13 +757,12 @@ Module Module1
         End If
     End Sub
     ''' <summary>
-    ''' Same levels as SetValues_1, but the font colour is the level colour itself, the _FG_2 fields
-    ''' are not written, and level 7 reads "Hazardous+".
+    ''' Same levels as SetValues_1, but no font colour is chosen: the _FG_2 fields are not written,
+    ''' and level 7 reads "Hazardous+".
     ''' </summary>
     Public Sub SetValues_2(ByVal ThisLevel As Integer, ByVal ThisPMVal As Integer)
 
         Dim AQI_NOW_COLOUR As Color
-        Dim AQI_FONT_COLOUR As Color
         Dim WarningText As String = ""
         Select Case ThisLevel
             Case 1
@@ -796,18 +787,17 @@ Module Module1
                 AQI_NOW_COLOUR = Color.DarkRed
                 WarningText = "Hazardous+"
         End Select
-        AQI_FONT_COLOUR = AQI_NOW_COLOUR
 
         If ThisPMVal = DO_25 Then
             AQI25_COLOUR_2 = AQI_NOW_COLOUR
             AQI25Warning_2 = WarningText
             AQI25TextColour_2 = AQI_NOW_COLOUR
-            AQI25GraphLNColour_2 = AQI_FONT_COLOUR
+            AQI25GraphLNColour_2 = AQI_NOW_COLOUR
         ElseIf ThisPMVal = DO_10 Then
             AQI10_COLOUR_2 = AQI_NOW_COLOUR
             AQI10Warning_2 = WarningText
             AQI10TextColour_2 = AQI_NOW_COLOUR
-            AQI10GraphLNColour_2 = AQI_FONT_COLOUR
+            AQI10GraphLNColour_2 = AQI_NOW_COLOUR
 
         End If
     End Sub
@@ -817,7 +807,6 @@ Module Module1
     Public Sub SetValues_3(ByVal ThisLevel As Integer, ByVal ThisPMVal As Integer)
 
         Dim AQI_NOW_COLOUR As Color
-        Dim AQI_FONT_COLOUR As Color
         Dim WarningText As String = ""
         Select Case ThisLevel
             Case 1
@@ -842,18 +831,17 @@ Module Module1
                 AQI_NOW_COLOUR = Color.DarkRed
                 WarningText = "Hazardous+"
         End Select
-        AQI_FONT_COLOUR = AQI_NOW_COLOUR
 
         If ThisPMVal = DO_25 Then
             AQI25_COLOUR_3 = AQI_NOW_COLOUR
             AQI25Warning_3 = WarningText
             AQI25TextColour_3 = AQI_NOW_COLOUR
-            AQI25GraphLNColour_3 = AQI_FONT_COLOUR
+            AQI25GraphLNColour_3 = AQI_NOW_COLOUR
         ElseIf ThisPMVal = DO_10 Then
             AQI10_COLOUR_3 = AQI_NOW_COLOUR
             AQI10Warning_3 = WarningText
             AQI10TextColour_3 = AQI_NOW_COLOUR
-            AQI10GraphLNColour_3 = AQI_FONT_COLOUR
+            AQI10GraphLNColour_3 = AQI_NOW_COLOUR
 
         End If
     End Sub
@@ -863,7 +851,6 @@ Module Module1
     Public Sub SetValues_4(ByVal ThisLevel As Integer, ByVal ThisPMVal As Integer)
 
         Dim AQI_NOW_COLOUR As Color
-        Dim AQI_FONT_COLOUR As Color
         Dim WarningText As String = ""
         Select Case ThisLevel
             Case 1
@@ -888,18 +875,17 @@ Module Module1
                 AQI_NOW_COLOUR = Color.DarkRed
                 WarningText = "Hazardous+"
         End Select
-        AQI_FONT_COLOUR = AQI_NOW_COLOUR
 
         If ThisPMVal = DO_25 Then
             AQI25_COLOUR_4 = AQI_NOW_COLOUR
             AQI25Warning_4 = WarningText
             AQI25TextColour_4 = AQI_NOW_COLOUR
-            AQI25GraphLNColour_4 = AQI_FONT_COLOUR
+            AQI25GraphLNColour_4 = AQI_NOW_COLOUR
         ElseIf ThisPMVal = DO_10 Then
             AQI10_COLOUR_4 = AQI_NOW_COLOUR
             AQI10Warning_4 = WarningText
             AQI10TextColour_4 = AQI_NOW_COLOUR
-            AQI10GraphLNColour_4 = AQI_FONT_COLOUR
+            AQI10GraphLNColour_4 = AQI_NOW_COLOUR
 
         End If
     End Sub
