@@ -219,9 +219,9 @@ Partial Public Class MAIN
         Dim VHandle As Integer
         Dim MyDoc As String = AppPath & "PMS7003 display.pdf"
         ' Empty, not Nothing: Mono's marshalling of these ByVal String arguments throws on Nothing.
-        Dim WindowHandle As String = ""
+        Dim Parameters As String = ""
         VHandle = GetDesktopWindow()
-        ShellExecute(VHandle, "Open", MyDoc, WindowHandle, 0, SW_SHOWNORMAL)
+        ShellExecute(VHandle, "Open", MyDoc, Parameters, 0, SW_SHOWNORMAL)
         Exit Sub
 Err_Sub:
         MsgBox(Err.Description)
@@ -240,7 +240,7 @@ Err_Sub:
                 ' redraw and its count are cleared.
                 If StartRecordOffset + HScrollBar.Value > TotalRecords Then
                     HBarValueChaged = False ' Upper end inscroll bar thummb pos (x, TotalRecords - Span + 1) to (x, _TotalREcords)
-                    fg = 0
+                    HBarSettleTicks = 0
                     Exit Sub
                 End If
 
@@ -248,15 +248,16 @@ Err_Sub:
             Case ThisButton.Scroll
                 StartRecordOffset = HScrollBar.Value
         End Select
-        fg = 0
+        HBarSettleTicks = 0
     End Sub
 
     Private Sub HScrollBar_ValueChanged(sender As Object, e As EventArgs) Handles HScrollBar.ValueChanged
         On Error Resume Next
         If DoLive Then Exit Sub
-        ' Each value change sets fg back to 0, so a redraw is put off while the bar keeps moving.
+        ' Each value change sets HBarSettleTicks back to 0, so a redraw is put off while the bar
+        ' keeps moving.
         HBarValueChaged = True
-        fg = 0
+        HBarSettleTicks = 0
     End Sub
 
     Private Sub LabelTime_MouseDown(sender As Object, e As MouseEventArgs)
@@ -284,17 +285,17 @@ Err_Sub:
             Exit Sub
         End If
 
-        ' The flag must still be set on a second tick (Vg reaching 2) before a redraw is
-        ' requested.
+        ' The flag must still be set on a second tick (VbarSettleTicks reaching 2) before a redraw
+        ' is requested.
         If VbarValueChaged = True Then
-            Vg += 1
-            If Vg > 1 Then
-                Vg = 0
+            VbarSettleTicks += 1
+            If VbarSettleTicks > 1 Then
+                VbarSettleTicks = 0
                 DrawFile = True
                 VbarValueChaged = False
             End If
         Else
-            Vg = 0
+            VbarSettleTicks = 0
         End If
 
         If HBarValueChaged Then
@@ -303,18 +304,18 @@ Err_Sub:
             If ButtonChanged Then
                 HBarValueChaged = False
                 ButtonChanged = False
-                fg = 0
+                HBarSettleTicks = 0
             End If
-            fg = fg + 1
-            ' As with Vg, the redraw fires on the second consecutive tick, which debounces
-            ' scroll-bar changes.
-            If fg > 1 Then
-                fg = 0
+            HBarSettleTicks = HBarSettleTicks + 1
+            ' As with VbarSettleTicks, the redraw fires on the second consecutive tick, which
+            ' debounces scroll-bar changes.
+            If HBarSettleTicks > 1 Then
+                HBarSettleTicks = 0
                 DrawFile = True
                 HBarValueChaged = False
             End If
         Else
-            fg = 0
+            HBarSettleTicks = 0
         End If
 
         If j = WindowState Then GoTo SkipStateChange

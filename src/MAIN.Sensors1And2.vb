@@ -333,14 +333,14 @@ Partial Public Class MAIN
         Static BuffCount_1 As Integer = 0
 
         Dim Bytes2Read As Integer
-        Dim Messys_1(4028) As Byte
+        Dim RXData_1(4028) As Byte
         Dim Count As Integer
 
         ' Receive sensor data and store in the RXbuffer
         If Startup Then Exit Sub
         ' Read takes at most 1024 bytes per call, and any more stay in the port for the next one.
         ' A read error jumps to ExitSub and the bytes are lost.
-        Bytes2Read = SerialPort1.Read(Messys_1, 0, 1024) 'READ ALL THE DATA GOING INTO THE COM PORT
+        Bytes2Read = SerialPort1.Read(RXData_1, 0, 1024) 'READ ALL THE DATA GOING INTO THE COM PORT
 
         ButLED.BackgroundImage = LED_RXON
         DataDisplay_S1.ButLED.BackgroundImage = LED_RXON
@@ -349,20 +349,20 @@ Partial Public Class MAIN
             Select Case DataState_1
                 Case 0
                     BuffCount_1 = 0
-                    If Messys_1(Count) = &H42 Then DataState_1 = 1
+                    If RXData_1(Count) = &H42 Then DataState_1 = 1
                 Case 1
                     DataState_1 = 0
-                    If Messys_1(Count) = &H4D Then DataState_1 = 2
+                    If RXData_1(Count) = &H4D Then DataState_1 = 2
                 Case 2
                     DataState_1 = 0
-                    If Messys_1(Count) = &H0 Then DataState_1 = 3
+                    If RXData_1(Count) = &H0 Then DataState_1 = 3
                 Case 3
                     DataState_1 = 0
-                    If Messys_1(Count) = &H1C Then DataState_1 = 4
+                    If RXData_1(Count) = &H1C Then DataState_1 = 4
                 Case 4
                     RXActive_1 = True
                     NoDataFlag_1 = False
-                    RXBuffer_1(BuffCount_1) = Messys_1(Count)
+                    RXBuffer_1(BuffCount_1) = RXData_1(Count)
                     BuffCount_1 = BuffCount_1 + 1
                     ' 0x1C in the header gives the 28 bytes that follow it: 12 data words,
                     ' version, error code and 2 checksum bytes. Bytes after a complete frame in

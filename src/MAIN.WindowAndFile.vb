@@ -496,17 +496,17 @@ L0:
         Dim MaximumPM10 As String
         Dim Pos1, Pos2, Length As Integer
         Dim FileReader As System.IO.StreamReader
-        Dim temp As String
+        Dim Title As String
         Dim Item As String
         RawData = ""
-        temp = ""
+        Title = ""
         DateTime2 = ""
         VScale = 10
         TotalRecords = 10
         FileSampRate = 1
         CurrentLoadedFile = "NO FILE"
         FileReader = New System.IO.StreamReader(FileName)
-        temp = Trim(FileReader.ReadLine)
+        Title = Trim(FileReader.ReadLine)
         ' Val returns 0 for an empty or non-numeric line.
         FileSampRate = Val(FileReader.ReadLine)
         DateTime1 = FileReader.ReadLine
@@ -606,7 +606,7 @@ L0:
 
 
         ' The title line joins the header values for display.
-        CurrentLoadedFile = temp & " - Start: " & DateTime1 & " @ " & StartAt & " - End: " & DateTime2 & " @ " & EndAt & " - MinPM2.5: " & MinimumPM25 & " - MaxPM2.5: " & MaximumPM25 & " - MinPM10: " & MinimumPM10 & " - MaxPM10: " & MaximumPM10
+        CurrentLoadedFile = Title & " - Start: " & DateTime1 & " @ " & StartAt & " - End: " & DateTime2 & " @ " & EndAt & " - MinPM2.5: " & MinimumPM25 & " - MaxPM2.5: " & MaximumPM25 & " - MinPM10: " & MinimumPM10 & " - MaxPM10: " & MaximumPM10
 
         Me.Text = FileName
 

@@ -180,8 +180,8 @@ Partial Public Class MAIN
 
 
     Private HBarValueChaged As Boolean = False
-    Private fg As Integer = 0
-    Private Vg As Integer = 0
+    Private HBarSettleTicks As Integer = 0
+    Private VbarSettleTicks As Integer = 0
     Private ButtonChanged As Boolean = False
 
 

@@ -1235,11 +1235,11 @@ SaveDataClose_4:
     ''' Formats a number rounded half away from zero to decp places (default 1) and ensures there is
     ''' a decimal point. For example, 3 gives "3.0" and 2.25 gives "2.3".
     ''' </summary>
-    Function Convert2Text(ByVal VoltsIn As Double, Optional ByVal decp As Byte = 1) As String
+    Function Convert2Text(ByVal Number As Double, Optional ByVal decp As Byte = 1) As String
         On Error Resume Next
         Dim ins As Integer
         Dim it As String
-        Dim IV As Double = Math.Round(VoltsIn, decp, MidpointRounding.AwayFromZero)
+        Dim IV As Double = Math.Round(Number, decp, MidpointRounding.AwayFromZero)
         it = IV.ToString
         ' Expects the current culture's ToString to use a point as the decimal separator.
         ins = InStr(it, ".")
