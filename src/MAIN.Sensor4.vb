@@ -15,13 +15,6 @@ Partial Public Class MAIN
         COM
     End Enum
 
-#Region "Do Current Data Variables 4"
-    '*****PM DUST VARIABLES******
-    'Values to be sent
-
-
-#End Region
-
 #Region "Get Do Current Data 4"
     Public Sub GetDust_4Data()
         On Error Resume Next
@@ -56,8 +49,8 @@ Partial Public Class MAIN
         ' version/error code, then the checksum.
         InputHigh_4 = RXBuffer_4(BuffPtr_4) : InputLow_4 = RXBuffer_4(BuffPtr_4 + 1) : BuffPtr_4 = BuffPtr_4 + 2
         CalcCheckSum_4 = CalcCheckSum_4 + InputHigh_4 + InputLow_4
-        ModVersion_4 = InputHigh_4     'Modbus version used here
-        RXErrorCode_4 = InputLow_4     'Receiver error code
+        ModVersion_4 = InputHigh_4     'Firmware version
+        RXErrorCode_4 = InputLow_4     'Sensor error code
 
 
         'This is the check sum number to test
@@ -107,7 +100,7 @@ Partial Public Class MAIN
                 LED_S4_Colour = LED_RXOFF
                 Exit Sub
             End If
-            TIME_IS_UP_4 = False
+            TIME_IS_UP_4 = 0
             AveragePM10_4 = 0
             AveragePM2_4 = 0
             AvgCount_4 = 0
@@ -173,7 +166,7 @@ AUTO_SAVE_ALL_DONE:
             End If
             TimeRunning_4 = 0
 AUTO_SAVE_ALL_DONE2:
-            TIME_IS_UP_4 = False
+            TIME_IS_UP_4 = 0
         Else
             AvgCount_4 += 1
             AveragePM2_4 += ConcPM2_5_CF1_4
@@ -243,7 +236,7 @@ AUTO_SAVE_ALL_DONE2:
     End Sub
 #End Region
 
-#Region "WiFi Communications RX NEW"
+#Region "Serial 4 Receive"
     Public Sub ComRX_ISR_4() Handles SerialPort4.DataReceived
         On Error GoTo ERR_HANDLER
         ' Static state and pointer keep a frame intact when it arrives split across several
