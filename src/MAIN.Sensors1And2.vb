@@ -21,7 +21,6 @@ Partial Public Class MAIN
 
         ' Cleared first so a frame already flagged by ComRX_ISR_1 is parsed only once.
         GotData_1 = False
-        'Line 2
         CalcCheckSum_1 = &HAB    'Byte 0 is 0xAB
         BuffPtr_1 = 0
         If NoDataFlag_1 Then
@@ -30,7 +29,6 @@ Partial Public Class MAIN
             CalcCheckSum_1 = 0     'If the sensor stops responding after sending valid data then all the data bytes will be 0
         Else
         End If
-        'Line 3
         'byte 1 is PM1.0      PM 1.0ug/m3 (CF = 1)
 
         'byte 2 is PM2.5      PM 2.5 um/m3 (CF = 1)
@@ -40,7 +38,6 @@ Partial Public Class MAIN
         ConcPM1_0_CF1_1 = GETSerial_1Data()
         ConcPM2_5_CF1_1 = GETSerial_1Data()
         ConcPM10_0_CF1_1 = GETSerial_1Data()
-        'Line 4
         'byte 4        PM 1.0 ug/m3 (atmos.)
         ' byte 5        PM 2.5 ug/m3 (atmos.)
         ' byte 6        PM 10 ug/m3 (atmos.)
@@ -48,7 +45,6 @@ Partial Public Class MAIN
         ConcPM1_0_amb_1 = GETSerial_1Data()
         ConcPM2_5_amb_1 = GETSerial_1Data()
         ConcPM10_0_amb_1 = GETSerial_1Data()
-        'Line 6
         'byte 7        particles > 0.3um/ 100ml air
         ' byte 8        particles > 0.5um/ 100ml air
         ' byte 9        particles > 1.0um/ 100ml air
@@ -64,7 +60,6 @@ Partial Public Class MAIN
 
         'Byte 13   Version       Firmware version
         'Byte 14   ERROR_CODE
-        'Line 7
 
         InputHigh_1 = RXBuffer_1(BuffPtr_1)     'byte 13 Version       Firmware version
         InputLow_1 = RXBuffer_1(BuffPtr_1 + 1)  'byte 14   ERROR_CODE
@@ -408,14 +403,12 @@ ExitSub:
     Sub GetDust_2Data()
         On Error Resume Next
         GotData_2 = False
-        'Line 2
         CalcCheckSum_2 = &HAB    'Byte 0 is 0xAB
         BuffPtr_2 = 0
         If NoDataFlag_2 Then
             CalcCheckSum_2 = 0     'If the sensor stops responding after sending valid data then all the data bytes will be 0
         Else
         End If
-        'Line 3
         'byte 1 is PM1.0      PM 1.0ug/m3 (CF = 1)
 
         'byte 2 is PM2.5      PM 2.5 um/m3 (CF = 1)
@@ -424,14 +417,12 @@ ExitSub:
         ConcPM1_0_CF1_2 = GETSerial_2Data()
         ConcPM2_5_CF1_2 = GETSerial_2Data()
         ConcPM10_0_CF1_2 = GETSerial_2Data()
-        'Line 4
         'byte 4        PM 1.0 ug/m3 (atmos.)
         ' byte 5        PM 2.5 ug/m3 (atmos.)
         ' byte 6        PM 10 ug/m3 (atmos.)
         ConcPM1_0_amb_2 = GETSerial_2Data()
         ConcPM2_5_amb_2 = GETSerial_2Data()
         ConcPM10_0_amb_2 = GETSerial_2Data()
-        'Line 6
         'byte 7        particles > 0.3um/ 100ml air
         ' byte 8        particles > 0.5um/ 100ml air
         ' byte 9        particles > 1.0um/ 100ml air
@@ -447,7 +438,6 @@ ExitSub:
 
         'Byte 13   Version       Firmware version
         'Byte 14   ERROR_CODE
-        'Line 7
 
         InputHigh_2 = RXBuffer_2(BuffPtr_2)     'byte 13 Version       Firmware version
         InputLow_2 = RXBuffer_2(BuffPtr_2 + 1)  'byte 14   ERROR_CODE
