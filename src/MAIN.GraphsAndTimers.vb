@@ -71,7 +71,7 @@ Partial Public Class MAIN
         On Error Resume Next
         Dim XValue As Integer
         Dim Gdata, MajVertVal As Integer
-        Dim YVVal As Double
+        Dim SamplesSinceMarker As Double
         Dim Xvsscale As Integer
         Dim XPos, XPosSub, MajTimeDiv As Integer
         Dim Message As String = ""
@@ -104,16 +104,16 @@ Partial Public Class MAIN
             gr.DrawLine(pen, Gmargin, Gdata, XPosSub, Gdata)
         Next
         'draw the x axies
-        YVVal = 10000
+        SamplesSinceMarker = 10000
         ' A floor of 10 keeps Gwidth / Scale_Span from dividing by zero.
         If Scale_Span < 10 Then Scale_Span = 10
         For XValue = 0 To Scale_Span       ' count across x following span parameter uising Multi sample offset 
             'Using sample offset.
             XPosSub = Gmargin - 5
             XPos = Gmargin + (Gwidth / Scale_Span) * XValue
-            ' YVVal starts at 10000, so the first pass (XValue 0) always draws a marker at the
-            ' origin. After that a marker is drawn every MajTimeDiv + MANADJ samples.
-            YVVal += 1
+            ' SamplesSinceMarker starts at 10000, so the first pass (XValue 0) always draws a marker
+            ' at the origin. After that a marker is drawn every MajTimeDiv + MANADJ samples.
+            SamplesSinceMarker += 1
             ' The label is in minutes from the start of the file. Example: offset 100, XValue 20,
             ' FileSampRate 30 gives 120 * 30 / 60 = 60.
             Message = Convert2Text((XValue + StartRecordOffset) * FileSampRate / (60), 1)
@@ -121,8 +121,8 @@ Partial Public Class MAIN
             ' the MANADJ adjustment.
             MajTimeDiv = Scale_Span / 20
 
-            If YVVal >= MajTimeDiv + MANADJ Then 'adjust this number to adjust the major marker placement sensitivity
-                YVVal = 0
+            If SamplesSinceMarker >= MajTimeDiv + MANADJ Then 'adjust this number to adjust the major marker placement sensitivity
+                SamplesSinceMarker = 0
                 gr.DrawLine(ScalePen, XPos, Gheight, XPos, 1)
                 gr.DrawLine(pen, XPos, Gheight + 4, XPos, Gheight + 10)
                 gr.DrawString(Message, myFont, myBrush, XPos - 12, Gheight + 14)
@@ -138,23 +138,21 @@ Partial Public Class MAIN
 
     Private Sub UpdateScale() 'used for files only 
         On Error Resume Next
-        Dim g1, i As Integer
+        Dim Record, i As Integer
         Dim XPos, XPosA, YValA, YValB As Integer
-        Dim YVScale As Integer
         Dim gr As Graphics = Me.CreateGraphics
-        YVScale = VScale
-        ' Segment i joins record g1 - 1 to record g1, so records StartRecordOffset to
+        ' Segment i joins records Record - 1 and Record, so records StartRecordOffset to
         ' StartRecordOffset + Scale_Span - 1 are read. Only sensor 1's arrays are plotted.
         For i = 1 To Scale_Span - 1
-            g1 = StartRecordOffset + i
+            Record = StartRecordOffset + i
             XPos = Gmargin + (Gwidth / Scale_Span) * (i - 1)
             XPosA = Gmargin + (Gwidth / Scale_Span) * (i)
             ' Example: VScale 50, Gheight 400, reading 25 gives 400 - 0.5 * 400 = 200, mid-height.
-            YValA = Gheight - (PM25_1(g1 - 1) / YVScale) * Gheight
-            YValB = Gheight - (PM25_1(g1) / YVScale) * Gheight
+            YValA = Gheight - (PM25_1(Record - 1) / VScale) * Gheight
+            YValB = Gheight - (PM25_1(Record) / VScale) * Gheight
             gr.DrawLine(penA, XPos, YValA, XPosA, YValB)
-            YValA = Gheight - (PM10_1(g1 - 1) / YVScale) * Gheight
-            YValB = Gheight - (PM10_1(g1) / YVScale) * Gheight
+            YValA = Gheight - (PM10_1(Record - 1) / VScale) * Gheight
+            YValB = Gheight - (PM10_1(Record) / VScale) * Gheight
             gr.DrawLine(penB, XPos, YValA, XPosA, YValB)
         Next 'draw graph
         gr.Dispose()
@@ -407,7 +405,7 @@ SkipStateChange:
         On Error Resume Next
         Dim XValue As Integer
         Dim Gdata, MajVertVal As Integer
-        Dim YVVal As Double
+        Dim SamplesSinceMarker As Double
         Dim Xvsscale As Integer
         Dim XPos, XPosSub, MajTimeDiv As Integer
         Dim Message As String = ""
@@ -432,18 +430,18 @@ SkipStateChange:
             gr.DrawLine(pen, Gmargin, Gdata, XPosSub, Gdata)
         Next
         'draw the x axies
-        YVVal = 10000
+        SamplesSinceMarker = 10000
         ' Live labels count minutes from the first sample, with no offset. Markers fall every
         ' LiveScale_Span / 20 samples and use no MANADJ; for example, a span of 200 gives a marker
         ' every 10 samples.
         For XValue = 0 To LiveScale_Span
             XPosSub = Gmargin - 5
             XPos = Gmargin + (Gwidth / LiveScale_Span) * XValue
-            YVVal += 1
+            SamplesSinceMarker += 1
             Message = Convert2Text((XValue * DustSampleRate) / (60), 1)
             MajTimeDiv = LiveScale_Span / 20
-            If YVVal >= MajTimeDiv Then
-                YVVal = 0
+            If SamplesSinceMarker >= MajTimeDiv Then
+                SamplesSinceMarker = 0
                 gr.DrawLine(ScalePen, XPos, Gheight, XPos, 1)
                 gr.DrawLine(pen, XPos, Gheight + 4, XPos, Gheight + 10)
                 gr.DrawString(Message, myFont, myBrush, XPos - 12, Gheight + 14)
