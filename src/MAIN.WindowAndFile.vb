@@ -15,7 +15,7 @@ Partial Public Class MAIN
     Public Sub SaveSettings()
         ' Save the top, left, height and width of the form 
         ' and the scroll bar values to the initialization file. 
-        On Error GoTo L0 'Error trap this.
+        On Error GoTo Err_Sub 'Error trap this.
 
         Dim filename As String = "Cht.ini"
         ' When the window is maximized or minimized its bounds are not the restore bounds, so the
@@ -227,7 +227,7 @@ Partial Public Class MAIN
         End If
         Exit Sub
 ' Any failure above ends the save with only a message.
-L0:
+Err_Sub:
         MsgBox(Err.Description)
     End Sub
 
@@ -585,7 +585,7 @@ L0:
 
         ' From here on an error shows a message and skips the remaining setup instead of being
         ' ignored.
-        On Error GoTo L0
+        On Error GoTo Err_Sub
         If VScale < 4 Then VScale = 4
         ' VScale is the largest reading, at least 10 from its start value, plus 3 of headroom. A
         ' peak of 57 gives 60, and a file whose readings are all below 10 gives 13.
@@ -611,7 +611,7 @@ L0:
         Me.Text = FileName
 
         Exit Sub
-L0:
+Err_Sub:
         MsgBox(Err.Description)
 
     End Sub

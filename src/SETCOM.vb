@@ -157,7 +157,7 @@ Public Class SetCOM
 
         ' The baud is stored even when the port is blank or COM0; it is only applied by reopening
         ' when a real port or NONE is set.
-        On Error GoTo L0
+        On Error GoTo Err_Sub
         If SetupLoading = True Then Exit Sub
 
         Select Case (ThisComPort)
@@ -182,7 +182,7 @@ Public Class SetCOM
         End Select
         OpenCOMMPort(ThisComPort)
         Exit Sub
-L0:
+Err_Sub:
         MsgBox("ListBaud_SelectedIndexChanged -> " + Err.Description)
     End Sub
 
@@ -190,7 +190,7 @@ L0:
     ''' Picking NONE makes OpenCOMMPort close the port and leave it closed.
     ''' </summary>
     Private Sub ListCom_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ListCom.SelectedIndexChanged
-        On Error GoTo L0
+        On Error GoTo Err_Sub
         If SetupLoading = True Then Exit Sub
 
         Select Case ThisComPort
@@ -207,7 +207,7 @@ L0:
         End Select
         OpenCOMMPort(ThisComPort)
         Exit Sub
-L0:
+Err_Sub:
         MsgBox("ListCOM_SelectedIndexChanged -> " + Err.Description)
     End Sub
 
@@ -216,7 +216,7 @@ L0:
     ''' sensor marked closed.
     ''' </summary>
     Public Sub OpenCOMMPort(ByVal PortNum As Integer)
-        On Error GoTo L0
+        On Error GoTo Err_Sub
 
         ThisComPort = PortNum
         Select Case PortNum
@@ -288,7 +288,7 @@ L0:
         Exit Sub
 
 ' Err.Description is copied before On Error Resume Next, which clears Err.
-L0:
+Err_Sub:
         Dim ERRT As String
         ERRT = Err.Description
         On Error Resume Next 'IGNORE ALL ERRORS FROM HERE ON IN SUB
@@ -304,7 +304,7 @@ L0:
         Dim TestTrim As String
         Dim LoopBaud As Integer
 
-        On Error GoTo L3
+        On Error GoTo Err_Sub
 
         ThisComPort = PortNum
  
@@ -338,7 +338,7 @@ L0:
         Next
         SetupLoading = False
         Exit Sub
-L3:
+Err_Sub:
         MsgBox("PortSelect-" + Str(PortNum) & " -> " & Err.Description)
         ' Resetting the flag here keeps the list handlers from staying disabled after an error.
         SetupLoading = False
@@ -349,7 +349,7 @@ L3:
 ''' this sensor's current port.
 ''' </summary>
 Public Sub RefreshPortsAndShowPort(ByVal PortNum As Integer)
-        On Error GoTo L15
+        On Error GoTo Err_Sub
         Dim LoopPort As Integer = 0
         Dim LoopComm As Integer = 0
         Dim LoopSelect As Integer
@@ -426,7 +426,7 @@ NEXTCOM4:
         End If
         SetupLoading = False
         Exit Sub
-L15:
+Err_Sub:
         MsgBox("RefreshPorts-" + Str(PortNum) & " -> " & Err.Description)
         SetupLoading = False
     End Sub
