@@ -273,13 +273,13 @@ Err_Sub:
 
     Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer1.Tick
         On Error Resume Next
-        ' j keeps the last window state seen. Drawing done through CreateGraphics is lost on
-        ' minimize or restore, so a change of state forces a full redraw.
-        Static j As Integer = WindowState
+        ' Drawing done through CreateGraphics is lost on minimize or restore, so a change of state
+        ' forces a full redraw.
+        Static LastWindowState As Integer = WindowState
 
-        ' j is updated while minimized, so the later restore is seen as a change.
+        ' LastWindowState is updated while minimized, so the later restore is seen as a change.
         If WindowState = FormWindowState.Minimized Then
-            j = WindowState
+            LastWindowState = WindowState
             Exit Sub
         End If
 
@@ -316,7 +316,7 @@ Err_Sub:
             HBarSettleTicks = 0
         End If
 
-        If j = WindowState Then GoTo SkipStateChange
+        If LastWindowState = WindowState Then GoTo SkipStateChange
         Me.Refresh()
         DrawButtons()
         If DoLive Then
@@ -325,7 +325,7 @@ Err_Sub:
             DrawFileGraph()
             UpdateScale()
         End If
-        j = WindowState
+        LastWindowState = WindowState
         ' The full redraw above already covers any pending file redraw.
         DrawFile = False
 SkipStateChange:
