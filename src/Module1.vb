@@ -372,11 +372,11 @@ Module Module1
         Select Case PM25
             Case 0 To 12
                 'Level One Good
-                AQI25_NOW_1 = 4.166666666666667 * (PM25 - 0) + 0
+                AQI25_NOW_1 = 50 / 12 * (PM25 - 0) + 0
                 AQI25_Level_1 = 1
             Case 13 To 35
                 'Level Two Moderate
-                AQI25_NOW_1 = 2.127659574468085 * (PM25 - 12) + 50
+                AQI25_NOW_1 = 50 / 23.5 * (PM25 - 12) + 50
                 AQI25_Level_1 = 2
             Case 36 To 55
                 'Level Three Unhealthy for Sesnstive Groups
@@ -384,7 +384,7 @@ Module Module1
                 AQI25_Level_1 = 3
             Case 56 To 150
                 'Level Four Unhealthy
-                AQI25_NOW_1 = 0.5263157894736842 * (PM25 - 55.5) + 150
+                AQI25_NOW_1 = 50 / 95 * (PM25 - 55.5) + 150
                 AQI25_Level_1 = 4
             Case 151 To 250
                 'Level Five Very Unhealthy
@@ -396,7 +396,7 @@ Module Module1
                 AQI25_Level_1 = 6
             Case 351 To 500
                 'Level Seven - Hazardous 
-                AQI25_NOW_1 = 0.6666666666666666 * (PM25 - 350.5) + 400
+                AQI25_NOW_1 = 100 / 150 * (PM25 - 350.5) + 400
                 AQI25_Level_1 = 7
         End Select
         SetValues_1(AQI25_Level_1, DO_25)
@@ -412,11 +412,11 @@ Module Module1
         Select Case PM25
             Case 0 To 12
                 'Level One Good
-                AQI25_NOW_2 = 4.166666666666667 * (PM25 - 0) + 0
+                AQI25_NOW_2 = 50 / 12 * (PM25 - 0) + 0
                 AQI25_Level_2 = 1
             Case 13 To 35
                 'Level Two Moderate
-                AQI25_NOW_2 = 2.127659574468085 * (PM25 - 12) + 50
+                AQI25_NOW_2 = 50 / 23.5 * (PM25 - 12) + 50
                 AQI25_Level_2 = 2
             Case 36 To 55
                 'Level Three Unhealthy for Sesnstive Groups
@@ -424,7 +424,7 @@ Module Module1
                 AQI25_Level_2 = 3
             Case 56 To 150
                 'Level Four Unhealthy
-                AQI25_NOW_2 = 0.5263157894736842 * (PM25 - 55.5) + 150
+                AQI25_NOW_2 = 50 / 95 * (PM25 - 55.5) + 150
                 AQI25_Level_2 = 4
             Case 151 To 250
                 'Level Five Very Unhealthy
@@ -436,7 +436,7 @@ Module Module1
                 AQI25_Level_2 = 6
             Case 351 To 500
                 'Level Seven - Hazardous 
-                AQI25_NOW_2 = 0.6666666666666666 * (PM25 - 350.5) + 400
+                AQI25_NOW_2 = 100 / 150 * (PM25 - 350.5) + 400
                 AQI25_Level_2 = 7
         End Select
         SetValues_2(AQI25_Level_2, DO_25)
@@ -452,11 +452,11 @@ Module Module1
         Select Case PM25
             Case 0 To 12
                 'Level One Good
-                AQI25_NOW_3 = 4.166666666666667 * (PM25 - 0) + 0
+                AQI25_NOW_3 = 50 / 12 * (PM25 - 0) + 0
                 AQI25_Level_3 = 1
             Case 13 To 35
                 'Level Two Moderate
-                AQI25_NOW_3 = 2.127659574468085 * (PM25 - 12) + 50
+                AQI25_NOW_3 = 50 / 23.5 * (PM25 - 12) + 50
                 AQI25_Level_3 = 2
             Case 36 To 55
                 'Level Three Unhealthy for Sesnstive Groups
@@ -464,7 +464,7 @@ Module Module1
                 AQI25_Level_3 = 3
             Case 56 To 150
                 'Level Four Unhealthy
-                AQI25_NOW_3 = 0.5263157894736842 * (PM25 - 55.5) + 150
+                AQI25_NOW_3 = 50 / 95 * (PM25 - 55.5) + 150
                 AQI25_Level_3 = 4
             Case 151 To 250
                 'Level Five Very Unhealthy
@@ -476,7 +476,7 @@ Module Module1
                 AQI25_Level_3 = 6
             Case 351 To 500
                 'Level Seven - Hazardous 
-                AQI25_NOW_3 = 0.6666666666666666 * (PM25 - 350.5) + 400
+                AQI25_NOW_3 = 100 / 150 * (PM25 - 350.5) + 400
                 AQI25_Level_3 = 7
         End Select
         SetValues_3(AQI25_Level_3, DO_25)
@@ -493,11 +493,11 @@ Module Module1
         Select Case PM25
             Case 0 To 12
                 'Level One Good
-                AQI25_NOW_4 = 4.166666666666667 * (PM25 - 0) + 0
+                AQI25_NOW_4 = 50 / 12 * (PM25 - 0) + 0
                 AQI25_Level_4 = 1
             Case 13 To 35
                 'Level Two Moderate
-                AQI25_NOW_4 = 2.127659574468085 * (PM25 - 12) + 50
+                AQI25_NOW_4 = 50 / 23.5 * (PM25 - 12) + 50
                 AQI25_Level_4 = 2
             Case 36 To 55
                 'Level Three Unhealthy for Sesnstive Groups
@@ -505,7 +505,7 @@ Module Module1
                 AQI25_Level_4 = 3
             Case 56 To 150
                 'Level Four Unhealthy
-                AQI25_NOW_4 = 0.5263157894736842 * (PM25 - 55.5) + 150
+                AQI25_NOW_4 = 50 / 95 * (PM25 - 55.5) + 150
                 AQI25_Level_4 = 4
             Case 151 To 250
                 'Level Five Very Unhealthy
@@ -517,7 +517,7 @@ Module Module1
                 AQI25_Level_4 = 6
             Case 351 To 500
                 'Level Seven - Hazardous 
-                AQI25_NOW_4 = 0.6666666666666666 * (PM25 - 350.5) + 400
+                AQI25_NOW_4 = 100 / 150 * (PM25 - 350.5) + 400
                 AQI25_Level_4 = 7
         End Select
         SetValues_4(AQI25_Level_4, DO_25)
@@ -542,7 +542,7 @@ Module Module1
         Select Case PM10
             Case 0 To 55
                 'Level One Good
-                AQI10_NOW_1 = 0.9090909090909091 * (PM10 - 0) + 0
+                AQI10_NOW_1 = 50 / 55 * (PM10 - 0) + 0
                 AQI10_Level_1 = 1
             Case 56 To 155
                 'Level Two Moderate
@@ -558,7 +558,7 @@ Module Module1
                 AQI10_Level_1 = 4
             Case 356 To 425
                 'Level Five Very Unhealthy
-                AQI10_NOW_1 = 1.4285714285714286 * (PM10 - 355) + 200
+                AQI10_NOW_1 = 100 / 70 * (PM10 - 355) + 200
                 AQI10_Level_1 = 5
             Case 426 To 505
                 'Level Six - Hazardous 
@@ -582,7 +582,7 @@ Module Module1
         Select Case PM10
             Case 0 To 55
                 'Level One Good
-                AQI10_NOW_2 = 0.9090909090909091 * (PM10 - 0) + 0
+                AQI10_NOW_2 = 50 / 55 * (PM10 - 0) + 0
                 AQI10_Level_2 = 1
             Case 56 To 155
                 'Level Two Moderate
@@ -598,7 +598,7 @@ Module Module1
                 AQI10_Level_2 = 4
             Case 356 To 425
                 'Level Five Very Unhealthy
-                AQI10_NOW_2 = 1.4285714285714286 * (PM10 - 355) + 200
+                AQI10_NOW_2 = 100 / 70 * (PM10 - 355) + 200
                 AQI10_Level_2 = 5
             Case 426 To 505
                 'Level Six - Hazardous 
@@ -622,7 +622,7 @@ Module Module1
         Select Case PM10
             Case 0 To 55
                 'Level One Good
-                AQI10_NOW_3 = 0.9090909090909091 * (PM10 - 0) + 0
+                AQI10_NOW_3 = 50 / 55 * (PM10 - 0) + 0
                 AQI10_Level_3 = 1
             Case 56 To 155
                 'Level Two Moderate
@@ -638,7 +638,7 @@ Module Module1
                 AQI10_Level_3 = 4
             Case 356 To 425
                 'Level Five Very Unhealthy
-                AQI10_NOW_3 = 1.4285714285714286 * (PM10 - 355) + 200
+                AQI10_NOW_3 = 100 / 70 * (PM10 - 355) + 200
                 AQI10_Level_3 = 5
             Case 426 To 505
                 'Level Six - Hazardous 
@@ -662,7 +662,7 @@ Module Module1
         Select Case PM10
             Case 0 To 55
                 'Level One Good
-                AQI10_NOW_4 = 0.9090909090909091 * (PM10 - 0) + 0
+                AQI10_NOW_4 = 50 / 55 * (PM10 - 0) + 0
                 AQI10_Level_4 = 1
             Case 56 To 155
                 'Level Two Moderate
@@ -678,7 +678,7 @@ Module Module1
                 AQI10_Level_4 = 4
             Case 356 To 425
                 'Level Five Very Unhealthy
-                AQI10_NOW_4 = 1.4285714285714286 * (PM10 - 355) + 200
+                AQI10_NOW_4 = 100 / 70 * (PM10 - 355) + 200
                 AQI10_Level_4 = 5
             Case 426 To 505
                 'Level Six - Hazardous 
